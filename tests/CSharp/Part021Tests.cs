@@ -1,0 +1,60 @@
+using System.Diagnostics;
+using System.IO;
+using Xunit;
+
+namespace Tests
+{
+	public class Part021Tests
+	{
+		// Runs buildSamples under Mono in a new folder holding a.csproj and sub/b.vbproj.
+		static string Run(string arguments, bool withInstallDir = false)
+		{
+			var folder = Directory.CreateTempSubdirectory().FullName;
+			File.WriteAllText(Path.Combine(folder, "a.csproj"), "");
+			Directory.CreateDirectory(Path.Combine(folder, "sub"));
+			File.WriteAllText(Path.Combine(folder, "sub", "b.vbproj"), "");
+			var start = new ProcessStartInfo("mono", Path.Combine(WebPage.Repo, "021_buildSamples/src/bin/buildSamples.exe") + " " + arguments)
+				{ WorkingDirectory = folder, RedirectStandardOutput = true };
+			start.Environment["MONO_IOMAP"] = "all";
+			start.Environment["MONO_REGISTRY_PATH"] = Path.Combine(WebPage.Repo, "run/registry");
+			start.Environment.Remove("VSINSTALLDIR");
+			if (withInstallDir) start.Environment["VSINSTALLDIR"] = Path.Combine(WebPage.Repo, "stubs/devenv/bin");
+			using var process = Process.Start(start);
+			var output = process.StandardOutput.ReadToEnd();
+			process.WaitForExit();
+			return output;
+		}
+
+		[Fact]
+		public void WithoutArgumentsPrintsUsage()
+		{
+			Assert.StartsWith("buildSamples [debug] [release] [named] [solution] [clean] [migrate] [7.0] [7.1]", Run(""));
+		}
+
+		[Fact]
+		public void BuildsEveryProjectInEveryConfigurationWithTheIdeOfVsInstallDir()
+		{
+			var output = Run("debug release debug", withInstallDir: true);
+			foreach (var line in new[] { "a.csproj /build debug", "a.csproj /build release", "sub/b.vbproj /build debug", "sub/b.vbproj /build release" })
+				Assert.Contains(line, output);
+			Assert.Equal(4, output.Split("devenv: ").Length - 1);
+		}
+
+		[Fact]
+		public void CleanWithoutConfigurationCleansEachProjectOnce()
+		{
+			var output = Run("clean 7.1");
+			Assert.Contains("stubs/devenv/bin/devenv.exe \".\\/a.csproj\" /clean", output);
+			Assert.Equal(2, output.Split("devenv: ").Length - 1);
+		}
+
+		[Fact]
+		public void CleanWithConfigurationRebuildsAndMigrateOnlyMigrates()
+		{
+			Assert.Contains("sub/b.vbproj /rebuild release", Run("clean release 7.0"));
+			var migrated = Run("migrate debug 7.0");
+			Assert.Contains("a.csproj /migratesettings", migrated);
+			Assert.DoesNotContain("/build", migrated);
+		}
+	}
+}
