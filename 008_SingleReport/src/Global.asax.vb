@@ -13,6 +13,7 @@ Partial Public Class [Global]
         InitializeComponent()
     End Sub
 
+    Private Sub InitializeComponent() : End Sub
 #End Region
 
     ''' <summary>

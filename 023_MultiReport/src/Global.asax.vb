@@ -14,6 +14,7 @@ Partial Public Class [Global]
         'Add any initialization after the InitializeComponent() call
     End Sub
 
+    Private Sub InitializeComponent() : End Sub
 #End Region
 
     ''' <summary>

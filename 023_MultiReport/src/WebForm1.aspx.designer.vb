@@ -26,4 +26,6 @@ Partial Public Class WebForm1
     '''修改它不如移动它到代码隐藏文件 (WebForm1.aspx.vb)。
     '''</remarks>
     Protected WithEvents Button1 As Global.System.Web.UI.WebControls.Button
+
+    Protected WithEvents _c1wr As Global.C1.Web.C1WebReport.C1WebReport
 End Class
