@@ -18,6 +18,8 @@ Partial Public Class [Global]
         'Add any initialization after the InitializeComponent() call
     End Sub
 
+    Private Sub InitializeComponent() : End Sub
+
 #End Region
 
     ''' <summary>
