@@ -1,6 +1,7 @@
 // Plain stand-in for the C1.Web.C1WebReport report viewer. It shows one report of a definition
 // file (see C1.Win.C1Report): the report's title and the records of its query, read through
-// System.Data.OleDb, as a table; paged with a bar of page links, or in a scrolling box.
+// System.Data.OleDb (a relative Data Source in the file's ConnectionString is taken from the
+// file's folder), as a table; paged with a bar of page links, or in a scrolling box.
 // ShowPDF answers the request with the same report as a PDF of plain text lines.
 using System;
 using System.Collections.Generic;
