@@ -153,16 +153,17 @@ namespace C1.Data
 							var key = rowset.Key.Select(k => row[k, state == DataViewRowState.Added ? DataRowVersion.Current : DataRowVersion.Original]);
 							if (state == DataViewRowState.Deleted)
 								Command(connection, "DELETE FROM " + into + where, key).ExecuteNonQuery();
-							else if (state == DataViewRowState.ModifiedCurrent)
-								Command(connection, "UPDATE " + into + " SET " + string.Join(", ", set.Select(f => "[" + f + "] = ?")) + where, set.Select(f => row[f]).Concat(key)).ExecuteNonQuery();
 							else
 							{
 								string[] insert = write.Where(f => !table.Columns[f].AutoIncrement).ToArray();
-								Command(connection, "INSERT INTO " + into + " (" + string.Join(", ", insert.Select(f => "[" + f + "]")) + ") VALUES ("
-									+ string.Join(", ", insert.Select(f => "?")) + ")", insert.Select(f => row[f])).ExecuteNonQuery();
-								foreach (string k in rowset.Key.Where(k => table.Columns[k].AutoIncrement))
+								if (state == DataViewRowState.ModifiedCurrent)
+									Command(connection, "UPDATE " + into + " SET " + string.Join(", ", set.Select(f => "[" + f + "] = ?")) + where, set.Select(f => row[f]).Concat(key)).ExecuteNonQuery();
+								else
+									Command(connection, "INSERT INTO " + into + " (" + string.Join(", ", insert.Select(f => "[" + f + "]")) + ") VALUES ("
+										+ string.Join(", ", insert.Select(f => "?")) + ")", insert.Select(f => row[f])).ExecuteNonQuery();
+								foreach (string k in rowset.Key.Where(k => state == DataViewRowState.Added && table.Columns[k].AutoIncrement))
 									row[k] = Command(connection, "SELECT MAX([" + k + "]) FROM " + into, new object[0]).ExecuteScalar();
-								// The new row is read back through the rowset, joined fields included.
+								// The saved row is read back through the rowset, joined fields included.
 								var saved = new DataTable();
 								new OleDbDataAdapter(Command(connection, rowset.Select(fields, true), rowset.Key.Select(k => row[k]))).Fill(saved);
 								foreach (DataColumn column in saved.Columns) row[column.ColumnName] = saved.Rows[0][column];
