@@ -1,0 +1,20 @@
+using System.Text.RegularExpressions;
+using Xunit;
+
+namespace Tests
+{
+	public class Part019Tests
+	{
+		// The page binds only on its first request: the second press works from the grid's view state.
+		[Fact]
+		public void MoreInfoSelectsTheRowAndShowsTheEmployee()
+		{
+			var page = WebPage.Open("/019_MoreInfo/MoreInfo/MoreInfo2.aspx").Click("C1WebGrid1$ctl03$btnMoreInfo");
+			Assert.Matches("<tr style=\"background-color:#FFCC66;\">\\s*<td><input [^>]*name=\"C1WebGrid1\\$ctl03\\$btnMoreInfo\"[^>]*/></td><td>Helen</td>", page.Html);
+			Assert.Contains("<b>Marsh, Helen</b><br>Sales Representative<hr><small>Handles independent delicatessens and speaks fluent Spanish.</small>", page.Html);
+			page = page.Click("C1WebGrid1$ctl05$btnMoreInfo");
+			Assert.Contains("<b>Whitfield, Karen</b><br>Sales Manager<hr>", page.Html);
+			Assert.Single(Regex.Matches(page.Html, "#FFCC66"));
+		}
+	}
+}
