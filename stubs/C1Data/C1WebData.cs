@@ -27,7 +27,7 @@ namespace C1.Web.Data
 		public override void Update()
 		{
 			base.Update();
-			if (GlobalCache.Read(DataSetDef) != null) GlobalCache.SaveChanges(this);
+			if (GlobalCache.Holds(DataSetDef)) GlobalCache.SaveChanges(this);
 			if (SessionCache.Holds(this)) SessionCache.SaveData(this);
 		}
 	}
@@ -67,6 +67,7 @@ namespace C1.Web.Data
 		// This run's files: a master left behind by an earlier run is never taken.
 		static readonly string Prefix = "global-" + Guid.NewGuid().ToString("N") + "-";
 		internal static DataSet Read(string dataSetDef) { return CacheFile.Read(Prefix + dataSetDef); }
+		internal static bool Holds(string dataSetDef) { return CacheFile.Exists(Prefix + dataSetDef); }
 		// The data set, its pending changes included, becomes the master copy.
 		public static void SaveChanges(C1WebDataSet dataSet) { CacheFile.Write(Prefix + dataSet.DataSetDef, dataSet.Data); }
 		// The next Fill reads the database.
