@@ -52,6 +52,8 @@ CONF
 
 export PATH="$run/bin:$PATH"
 export MONO_IOMAP=all
+# Mono compiles the pages in a folder under the temp folder: one of its own for each host.
+export TMPDIR="$run/tmp"
 export MONO_REGISTRY_PATH="$repo/run/registry"
 export OLEDB_DATA_DIR="$repo/common"
 fastcgi-mono-server4 --applications="$apps" --socket="unix:$run/fastcgi.sock" \
