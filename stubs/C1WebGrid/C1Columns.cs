@@ -1,20 +1,52 @@
 // Stand-in for the columns of ComponentOne's C1.Web.C1WebGrid grid control (bound and
-// template columns and their collection), written from the pages that use it.
+// template columns, their grouping settings and their collection), written from the pages
+// that use it.
 using System;
 using System.Collections;
 using System.Collections.ObjectModel;
+using System.ComponentModel;
 using System.Web.UI;
 using System.Web.UI.WebControls;
 
 namespace C1.Web.C1WebGrid
 {
+	public enum RowMergeEnum { None, Free }
+	public enum AggregateEnum { None, Sum, Custom }
+	public enum GroupPositionEnum { None, Header, HeaderAndFooter, FooterInHeader }
+
 	// A column fills its cell of every row the grid builds; the header cell shows HeaderText,
 	// as a sort link when the grid allows sorting and the column has a SortExpression.
+	// Visible, RowMerge, Aggregate and GroupInfo are kept in the grid's view state.
 	[ParseChildren(true)]
 	public abstract class C1Column
 	{
 		public string HeaderText { get; set; } = "";
 		public string SortExpression { get; set; } = "";
+		public bool Visible { get; set; } = true;
+		public RowMergeEnum RowMerge { get; set; }
+		public AggregateEnum Aggregate { get; set; }
+		[PersistenceMode(PersistenceMode.InnerProperty), DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
+		public C1GroupInfo GroupInfo { get; } = new C1GroupInfo();
+
+		// The row's value in this column, and a value as the column shows it.
+		internal virtual object Value(object dataItem) { return null; }
+		internal virtual string Format(object value) { return Convert.ToString(value); }
+
+		internal object[] Save(int declared)
+		{
+			return new object[] { declared, Visible, (int)RowMerge, (int)Aggregate, (int)GroupInfo.Position, GroupInfo.HeaderText, GroupInfo.FooterText, ((IStateManager)GroupInfo.HeaderStyle).SaveViewState() };
+		}
+
+		internal void Load(object[] state)
+		{
+			Visible = (bool)state[1];
+			RowMerge = (RowMergeEnum)state[2];
+			Aggregate = (AggregateEnum)state[3];
+			GroupInfo.Position = (GroupPositionEnum)state[4];
+			GroupInfo.HeaderText = (string)state[5];
+			GroupInfo.FooterText = (string)state[6];
+			((IStateManager)GroupInfo.HeaderStyle).LoadViewState(state[7]);
+		}
 
 		internal virtual void InitializeCell(TableCell cell, C1GridItem item, C1WebGrid grid)
 		{
@@ -35,6 +67,15 @@ namespace C1.Web.C1WebGrid
 		public bool ReadOnly { get; set; }
 		public IDictionary ValueList { get; set; }
 
+		internal override object Value(object dataItem) { return DataBinder.GetPropertyValue(dataItem, DataField); }
+
+		internal override string Format(object value)
+		{
+			string text = Convert.ToString(value);
+			if (ValueList != null && ValueList.Contains(text)) return Convert.ToString(ValueList[text]);
+			return DataFormatString != "" && value != DBNull.Value ? string.Format(DataFormatString, value) : text;
+		}
+
 		internal override void InitializeCell(TableCell cell, C1GridItem item, C1WebGrid grid)
 		{
 			base.InitializeCell(cell, item, grid);
@@ -43,11 +84,9 @@ namespace C1.Web.C1WebGrid
 			if (box != null) cell.Controls.Add(box);
 			cell.DataBinding += delegate
 			{
-				object value = DataBinder.GetPropertyValue(item.DataItem, DataField);
-				string text = Convert.ToString(value);
-				if (box != null) { box.Text = text; return; }
-				if (ValueList != null && ValueList.Contains(text)) text = Convert.ToString(ValueList[text]);
-				else if (DataFormatString != "" && value != DBNull.Value) text = string.Format(DataFormatString, value);
+				object value = Value(item.DataItem);
+				if (box != null) { box.Text = Convert.ToString(value); return; }
+				string text = Format(value);
 				cell.Text = text == "" ? "&nbsp;" : text;
 			};
 		}
@@ -70,6 +109,17 @@ namespace C1.Web.C1WebGrid
 			ITemplate template = item.ItemType == C1ListItemType.EditItem && EditItemTemplate != null ? EditItemTemplate : ItemTemplate;
 			if (template != null) template.InstantiateIn(cell);
 		}
+	}
+
+	// How the column groups the rows: where its group rows go, their texts ({0} stands for the
+	// group's value) and the style of its group headers.
+	[TypeConverter(typeof(ExpandableObjectConverter))]
+	public class C1GroupInfo
+	{
+		public GroupPositionEnum Position { get; set; }
+		public string HeaderText { get; set; } = "{0}";
+		public string FooterText { get; set; } = "{0}";
+		[PersistenceMode(PersistenceMode.InnerProperty)] public TableItemStyle HeaderStyle { get; } = new TableItemStyle();
 	}
 
 	public class C1ColumnCollection : Collection<C1Column>
