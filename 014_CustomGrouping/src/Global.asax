@@ -1,0 +1,1 @@
+<%@ Application Codebehind="CustomGrouping/global.asax.vb" Inherits="CustomGrouping.Global" %>
