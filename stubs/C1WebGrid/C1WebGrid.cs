@@ -274,10 +274,10 @@ namespace C1.Web.C1WebGrid
 			if (count == 0) div.Controls.Add(new LiteralControl(" (none: use a header's [group] link)"));
 			for (int c = 0; c < count; c++)
 			{
-				div.Controls.Add(new LiteralControl(" " + columns[c].HeaderText + " "));
-				if (c > 0) div.Controls.Add(MoveLink("&lt;", c, c - 1, true));
-				if (c < count - 1) div.Controls.Add(MoveLink("&gt;", c, c + 1, true));
-				div.Controls.Add(MoveLink("[x]", c, count - 1, false));
+				div.Controls.Add(new LiteralControl(" " + columns[c].HeaderText));
+				if (c > 0) AddMoveLink(div, "&lt;", c, c - 1, true);
+				if (c < count - 1) AddMoveLink(div, "&gt;", c, c + 1, true);
+				AddMoveLink(div, "[x]", c, count - 1, false);
 			}
 			return div;
 		}
@@ -294,14 +294,15 @@ namespace C1.Web.C1WebGrid
 		{
 			int count = Grouped();
 			if (c < count) return;
-			cell.Controls.Add(MoveLink("[group]", c, count, true));
-			if (c > count) cell.Controls.Add(MoveLink("&lt;", c, c - 1, false));
-			if (c < columns.Count - 1) cell.Controls.Add(MoveLink("&gt;", c, c + 1, false));
+			AddMoveLink(cell, "[group]", c, count, true);
+			if (c > count) AddMoveLink(cell, "&lt;", c, c - 1, false);
+			if (c < columns.Count - 1) AddMoveLink(cell, "&gt;", c, c + 1, false);
 		}
 
-		static LinkButton MoveLink(string text, int from, int to, bool group)
+		static void AddMoveLink(Control parent, string text, int from, int to, bool group)
 		{
-			return new LinkButton { Text = text, CommandName = "Move", CommandArgument = from + "," + to + "," + group, CausesValidation = false };
+			parent.Controls.Add(new LiteralControl(" "));
+			parent.Controls.Add(new LinkButton { Text = text, CommandName = "Move", CommandArgument = from + "," + to + "," + group, CausesValidation = false });
 		}
 
 		// Moves a column to another place, into the grouping area, within it or out of it.

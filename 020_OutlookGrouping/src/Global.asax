@@ -1,0 +1,1 @@
+<%@ Application Codebehind="OutlookGrouping/Global.asax.vb" Inherits="OutlookGrouping.Global" %>
