@@ -33,7 +33,7 @@
 		</c1:C1MenuItem>
 		<c1:C1MenuItem id="C1MenuItem52" runat="server" Text="Help">
 			<c1:C1SubMenu id="c1SubMenu16" runat="server">
-				<c1:C1MenuItem id="c1miGoToC1" runat="server" Text="ComponentOne on the web" />
+				<c1:C1MenuItem id="c1miGoToC1" runat="server" Text="Visit the web site" />
 				<c1:C1MenuItem id="C1MenuItem53" runat="server" Text="Contents" />
 				<c1:C1MenuItem id="C1MenuItem54" runat="server" Text="About" />
 			</c1:C1SubMenu>

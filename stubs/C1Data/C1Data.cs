@@ -1,4 +1,4 @@
-// Stand-in for C1.Data (ComponentOne's data sets over a schema), written from its callers.
+// Stand-in for C1.Data (data sets over a schema), written from its callers.
 // A schema (XML; see 022_DataLibrary/src/Schema.xml) names the connection, the rowsets with their
 // fields, the relations and the data set definitions. A C1DataSet fills a System.Data.DataSet with
 // one table per table view of its definition through the OleDb stand-in, and writes its pending

@@ -1,4 +1,4 @@
-// Stand-in for C1.Web.Data (ComponentOne's data sets on web pages), written from its callers: a
+// Stand-in for C1.Web.Data (data sets on web pages), written from its callers: a
 // C1DataSet on a page, and the session and global caches that keep data sets between requests
 // as files in the folder that web.config's appSetting "C1DataCacheFolder" names (relative to the
 // application root). A cached data set keeps its pending changes.

@@ -1,4 +1,4 @@
-// Stand-in for the columns of ComponentOne's C1.Web.C1WebGrid grid control (bound and
+// Stand-in for the columns of the C1.Web.C1WebGrid grid control (bound and
 // template columns, their grouping settings and their collection), written from the pages
 // that use it.
 using System;

@@ -1,4 +1,4 @@
-// Stand-in for the rows and event arguments of ComponentOne's C1.Web.C1WebGrid grid control,
+// Stand-in for the rows and event arguments of the C1.Web.C1WebGrid grid control,
 // written from the pages that use it (also the grouping rows and the grouping events).
 using System;
 using System.Web.UI;

@@ -1,4 +1,4 @@
-// Stand-in for ComponentOne's C1.Web.C1WebGrid grid control (assembly C1.Web.C1WebGrid),
+// Stand-in for the C1.Web.C1WebGrid grid control (assembly C1.Web.C1WebGrid),
 // written from the pages that use it: binding, declared columns, paging (also custom),
 // sorting, editing, selection and row commands, grouping (group rows, totals, merged cells)
 // and grouping by columns, with its rows and columns kept across postbacks.
