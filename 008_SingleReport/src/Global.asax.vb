@@ -13,7 +13,6 @@ Partial Public Class [Global]
         InitializeComponent()
     End Sub
 
-    Private Sub InitializeComponent() : End Sub
 #End Region
 
     ''' <summary>

@@ -14,7 +14,6 @@ Partial Public Class [Global]
         'Add any initialization after the InitializeComponent() call
     End Sub
 
-    Private Sub InitializeComponent() : End Sub
 #End Region
 
     ''' <summary>
