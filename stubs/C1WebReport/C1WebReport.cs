@@ -43,11 +43,15 @@ namespace C1.Web.C1WebReport
 		// A page link posts back the page number (from 1).
 		public void RaisePostBackEvent(string eventArgument) { PageIndex = int.Parse(eventArgument) - 1; }
 
-		// Reads the chosen report (the first when none is named) and the records of its query.
+		// Reads the chosen report (the first when none is named) and the records of its query;
+		// null, with no title and no fields, when the file holds no such report.
 		DataTable Run(out string title, out string[] fields)
 		{
 			string file = Page.MapPath(ReportSource.FileName);
-			XElement root = XDocument.Load(file).Root, def = root.Elements("Report").First(r => ReportSource.ReportName == "" || (string)r.Attribute("Name") == ReportSource.ReportName);
+			XElement root = XDocument.Load(file).Root, def = root.Elements("Report").FirstOrDefault(r => ReportSource.ReportName == "" || (string)r.Attribute("Name") == ReportSource.ReportName);
+			title = "";
+			fields = new string[0];
+			if (def == null) return null;
 			string connection = Regex.Replace((string)root.Attribute("ConnectionString"), @"(Data Source\s*=\s*)([^;]*)", m => m.Groups[1].Value +
 				Path.GetFullPath(Path.Combine(Path.GetDirectoryName(file), m.Groups[2].Value.Trim().Replace('\\', '/'))), RegexOptions.IgnoreCase);
 			title = (string)def.Attribute("Title");
@@ -70,6 +74,7 @@ namespace C1.Web.C1WebReport
 		{
 			string title; string[] fields;
 			DataTable table = Run(out title, out fields);
+			if (table == null) return;
 			int count = table.Rows.Count, pages = Paged ? Math.Max(1, (count + RecordsPerPage - 1) / RecordsPerPage) : 1;
 			int page = Math.Min(PageIndex, pages - 1), first = Paged ? page * RecordsPerPage : 0, last = Paged ? Math.Min(count, first + RecordsPerPage) : count;
 			w.Write("<h3>" + HttpUtility.HtmlEncode(title) + "</h3>");
@@ -88,11 +93,12 @@ namespace C1.Web.C1WebReport
 			w.Write("</table>");
 		}
 
-		// Answers the request with the report as a PDF: the title, then one line a record.
+		// Answers the request with the report as a PDF: the title, then one line a record (an
+		// empty page when there is no report).
 		public void ShowPDF()
 		{
 			string title; string[] fields;
-			DataTable table = Run(out title, out fields);
+			DataTable table = Run(out title, out fields) ?? new DataTable();
 			var lines = new List<string[]> { fields };
 			lines.AddRange(table.Rows.Cast<DataRow>().Select(r => fields.Select(f => Text(r[f])).ToArray()));
 			var pages = new List<string>();

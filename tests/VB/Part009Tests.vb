@@ -54,8 +54,9 @@ Public Class Part009Tests
 		page = page.PostBack("DataGrid1$ctl01$ctl00")
 		page.Fields("DataGrid1$ctl01$ctl03") = "Spring Water"
 		page.Fields("DataGrid1$ctl01$ctl05") = "10.25"
+		page.Fields("DataGrid1$ctl01$ddlEditCategory") = "8"
 		page = page.PostBack("DataGrid1$ctl01$ctl00")
-		Assert.Equal("1 Spring Water Beverages 24 - 500 ml bottles 10.25 120", Products(page)(0))
+		Assert.Equal("1 Spring Water Seafood 24 - 500 ml bottles 10.25 120", Products(page)(0))
 		Assert.Equal(Products(page)(0), Products(WebPage.Open(Page1))(0))
 		page.Click("btnRejectChanges")
 		Assert.Equal("1 Highland Spring Water Beverages 24 - 500 ml bottles 9.50 120", Products(WebPage.Open(Page1))(0))
@@ -72,7 +73,7 @@ Public Class Part009Tests
 		page.Fields("txtUnitPrice") = "3.5"
 		page.Fields("txtUnitsInStock") = "7"
 		page = page.Click("btnAdd").PostBack(Link(page, 2, 1))
-		Assert.Equal("-1 Test Tea 1 box 3.50 7", Products(page).Last())
+		Assert.Equal("-1 Test Tea Beverages 1 box 3.50 7", Products(page).Last())
 		Assert.DoesNotContain(Products(WebPage.Open(Page1)), Function(p) p.StartsWith("2 "))
 		page = page.Click("btnRefresh")
 		Assert.Equal(38, Products(page).Count)

@@ -28,8 +28,8 @@ Public Class Part015Tests
 		Assert.Contains("There is no territory with this ID.", unknown.Html)
 		Assert.Equal(10, Assignments(unknown).Count)
 		page = Add(page, "9", "14003")
-		Assert.Equal("14003", Assignments(page).Last())
-		Assert.Equal("14003", Assignments(WebPage.Open(Page1)).Last())
+		Assert.Equal("Grace Tanaka 14003 Sandhill Plains", Assignments(page).Last())
+		Assert.Equal("Grace Tanaka 14003 Sandhill Plains", Assignments(WebPage.Open(Page1)).Last())
 		Assert.Equal(10, Assignments(page.Click("btnRefresh1")).Count)
 	End Sub
 

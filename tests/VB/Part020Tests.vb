@@ -28,7 +28,20 @@ Public Class Part020Tests
 		page = Follow(Follow(page, "Grouped by:", "[x]"), "Grouped by:", "[x]")
 		Assert.Contains("Grouped by: (none", page.Html)
 		Assert.DoesNotContain("colspan", page.Html)
-		Assert.Equal(100, Regex.Matches(page.Html, "<tr>").Count)
+		Assert.Equal(106, Regex.Matches(page.Html, "<tr>").Count)
+	End Sub
+
+	' Jet's TOP 100 keeps the orders tied with the hundredth: all 13 of Norway's.
+	' Grouped by Country, a click on its header sorts the groups; a second click reverses them.
+	<Fact>
+	Public Sub KeepsTheTiesOfTheTopAndAClickOnAGroupedColumnSortsItsGroups()
+		Dim page = Follow(WebPage.Open(Path), ">Country</a>", "[group]")
+		Assert.Equal(106, Regex.Matches(page.Html, "<tr>").Count)
+		Assert.Equal(13, Regex.Matches(page.Html, "<td>Norway</td>").Count)
+		page = Follow(page, "<table", "Country")
+		Assert.Equal("Brazil", Regex.Match(page.Html, "Country: (\w+)</td>").Groups(1).Value)
+		page = Follow(page, "<table", "Country")
+		Assert.Equal("Norway", Regex.Match(page.Html, "Country: (\w+)</td>").Groups(1).Value)
 	End Sub
 
 	' Employee moves right past Order; a header click then sorts each Shipper group by order.
@@ -37,7 +50,7 @@ Public Class Part020Tests
 		Dim page = Follow(WebPage.Open(Path), ">Employee</a>", "&gt;")
 		Assert.Matches("<td>GALEO</td><td>5006</td><td>4</td><td>Santos</td>", page.Html)
 		page = Follow(Follow(page, ">Shipper</a>", "[group]"), "<table", "Order")
-		Dim first = DemoDatabase.Query("SELECT min(OrderID) FROM (SELECT * FROM Orders ORDER BY ShipCountry, CustomerID LIMIT 100) WHERE ShipVia = 2")
+		Dim first = DemoDatabase.Query("SELECT min(OrderID) FROM (SELECT *, RANK() OVER (ORDER BY ShipCountry, CustomerID) AS r FROM Orders) WHERE r <= 100 AND ShipVia = 2")
 		Assert.Matches($"Shipper: 2</td>\s*</tr><tr>\s*<td>2</td><td>\w+</td><td>{first}</td>", page.Html)
 	End Sub
 End Class
