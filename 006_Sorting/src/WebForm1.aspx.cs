@@ -28,7 +28,7 @@ namespace Sorting
 		private void Page_Load(object sender, System.EventArgs e)
 		{
 			// The database is read only on the first request. Postbacks rebind from the DataSet
-			// held in Session.
+			// held in Session, or read it again when the session has lost it.
 			if (!IsPostBack) 
 			{
 				DataFromSourceToMemory("MyDataSet");
@@ -275,6 +275,12 @@ namespace Sorting
 			// The key must match the one passed in Page_Load, and the table name must match the
 			// one used in Fill.
 			DataSet dataPair = (DataSet)Session["MyDataSet"];
+			// An expired session holds no copy: read the database again.
+			if (dataPair == null)
+			{
+				DataFromSourceToMemory("MyDataSet");
+				dataPair = (DataSet)Session["MyDataSet"];
+			}
 			DataView dataView = dataPair.Tables["MyList"].DefaultView;
 			dataView.Sort = PrepareSortExpression();
 			C1WebGrid1.DataSource = dataView;
@@ -293,6 +299,7 @@ namespace Sorting
 			// common\WebGridDemo.mdb is appended, so "A\B\bin" becomes
 			// "A\B\common\WebGridDemo.mdb".
 			string sourcePath = (string)prodKey.GetValue(null);
+			prodKey.Close();
 			int iPos = sourcePath.LastIndexOf("\\");
 			sourcePath = sourcePath.Substring(0, iPos) + "\\common\\WebGridDemo.mdb";
 			return BID + ";Data Source=" + sourcePath;

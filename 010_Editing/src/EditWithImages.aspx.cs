@@ -196,8 +196,14 @@ namespace Editing
 			objCmd.Parameters.Add(paramEmplID);
 
 			objConn.Open();
-			objCmd.ExecuteNonQuery();
-			objConn.Close();
+			try
+			{
+				objCmd.ExecuteNonQuery();
+			}
+			finally
+			{
+				objConn.Close();
+			}
 		
 			// ... and return the editable item to normal mode.
 			C1WebGrid1.EditItemIndex = -1;
@@ -216,6 +222,7 @@ namespace Editing
             string rootpath;
 			key = Registry.LocalMachine.OpenSubKey(@"SOFTWARE\Microsoft\.NETFramework\AssemblyFolders\C1StudioASP");
 			rootpath = (string)key.GetValue(null);
+			key.Close();
 			int i = rootpath.LastIndexOf(@"\");
 			// The registry default value is a folder path; its last segment is dropped and
 			// common\WebGridDemo.mdb is appended, e.g. "X\bin" becomes "X\common\WebGridDemo.mdb".

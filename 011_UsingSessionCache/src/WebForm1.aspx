@@ -1,4 +1,4 @@
-<%@ Page Language="vb" AutoEventWireup="false" Codebehind="WebForm1.aspx.vb" Inherits="UsingSessionCache.WebForm1" %><% If Request.QueryString("id") Is Nothing Then ' a request with an id gets the photo alone %>
+<%@ Page Language="vb" AutoEventWireup="false" Codebehind="WebForm1.aspx.vb" Inherits="UsingSessionCache.WebForm1" %>
 <html>
 <head><title>Using the session cache</title></head>
 <body>
@@ -29,4 +29,3 @@
 </form>
 </body>
 </html>
-<% End If %>

@@ -62,6 +62,7 @@ Public Class WebForm1
 
                 Response.BinaryWrite(bytes2)
             End If
+            Response.End()
         Else
             ' On postbacks the handlers rebind after changing the edit index.
             If Not IsPostBack Then
@@ -119,7 +120,7 @@ Public Class WebForm1
         Dim o As Object = DBNull.Value
         If Not s Is Nothing Then
             For Each row2 As C1DataRow In rows
-                If TypeOf row2("LastName") Is String And _
+                If TypeOf row2("LastName") Is String AndAlso _
                         String.Compare(CType(row2("LastName"), String), s, True) = 0 Then
                     o = row2("EmployeeID")
                     Exit For
@@ -142,8 +143,9 @@ Public Class WebForm1
 
     Private Sub btnUpdate_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnUpdate2.Click, btnUpdate1.Click
         Me.DataList1.EditItemIndex = -1
-        ' Writes the pending changes in the dataset to the database.
+        ' Writes the pending changes in the dataset to the database, then caches the saved copy.
         Me.C1WebEmployeesDataSet.Update()
+        SessionCache.SaveData(Me.C1WebEmployeesDataSet)
         BindList()
     End Sub
 

@@ -156,6 +156,7 @@ namespace CustomPaging
 				+ @"Jet OLEDB:SFP=False";
 			RegistryKey regkey = Registry.LocalMachine.OpenSubKey(@"SOFTWARE\Microsoft\.NETFramework\AssemblyFolders\C1StudioASP");
 			string path = (string)regkey.GetValue(null);
+			regkey.Close();
 			// The last folder of the key's default value is replaced, so a value of A\B becomes
 			// A\common\WebGridDemo.mdb.
 			int p = path.LastIndexOf(@"\");

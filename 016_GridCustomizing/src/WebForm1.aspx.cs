@@ -47,6 +47,7 @@ namespace GridCustomizing
 			string THE_STRING = "Provider=Microsoft.Jet.OLEDB.4.0;Password=\"\";User ID=Admin;Mode=Share Deny None;Extended Properties=\"\";Jet OLEDB:System database=\"\";Jet OLEDB:Registry Path=\"\";Jet OLEDB:Database Password=\"\";Jet OLEDB:Engine Type=4;Jet OLEDB:Database Locking Mode=0;Jet OLEDB:Global Partial Bulk Ops=2;Jet OLEDB:Global Bulk Transactions=1;Jet OLEDB:New Database Password=\"\";Jet OLEDB:Create System Database=False;Jet OLEDB:Encrypt Database=False;Jet OLEDB:Don't Copy Locale on Compact=False;Jet OLEDB:Compact Without Replica Repair=False;Jet OLEDB:SFP=False";
 			RegistryKey regFolder = Registry.LocalMachine.OpenSubKey("SOFTWARE\\Microsoft\\.NETFramework\\AssemblyFolders\\C1StudioASP");
 			string dbFolder = (String)regFolder.GetValue(null);
+			regFolder.Close();
 			int Place1 = dbFolder.LastIndexOf("\\");
 			// Drops the last segment of the registered folder path and appends
 			// common\WebGridDemo.mdb, so C:\A\B becomes C:\A\common\WebGridDemo.mdb.

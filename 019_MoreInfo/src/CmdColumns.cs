@@ -73,19 +73,19 @@ namespace MoreInfo
 
 		/// <summary>
 		/// The reader must be positioned on a row with lastname, firstname, title and notes
-		/// columns. The output is HTML markup for the label.
+		/// columns. The output is HTML markup for the label, with the column values encoded.
 		/// </summary>
 		private string BuildMoreInfoText(OleDbDataReader dr)
 		{
 			System.Text.StringBuilder buf = new System.Text.StringBuilder();
 
 			buf.Append("<b>");
-			buf.Append(dr["lastname"] + ", " + dr["firstname"]);
+			buf.Append(Server.HtmlEncode(dr["lastname"] + ", " + dr["firstname"]));
 			buf.Append("</b>");
 			buf.Append("<br>");
-			buf.Append(dr["title"] + "<hr>");
+			buf.Append(Server.HtmlEncode(dr["title"].ToString()) + "<hr>");
 			buf.Append("<small>");
-			buf.Append(dr["notes"]);
+			buf.Append(Server.HtmlEncode(dr["notes"].ToString()));
 			buf.Append("</small>");
 
 			return buf.ToString();
@@ -117,20 +117,23 @@ namespace MoreInfo
 				// open the connection
 				myConnection.Open( );
 			
-				// prepare the containter for the query results
-				OleDbDataReader dr = myCommand.ExecuteReader( );
+				try
+				{
+					// prepare the containter for the query results
+					OleDbDataReader dr = myCommand.ExecuteReader( );
 
-				// load the result set
-				dr.Read();
-
-				// bind the MoreInfoC1 control to the results
-				MoreInfoC1.Text = BuildMoreInfoText(dr);
+					// load the result set (none when the employee is no longer there)
+					// and bind the MoreInfoC1 control to the results
+					MoreInfoC1.Text = dr.Read() ? BuildMoreInfoText(dr) : "";
 			
-				// close the reader (container)
-				dr.Close();
-			
-				// close off the connection
-				myConnection.Close();
+					// close the reader (container)
+					dr.Close();
+				}
+				finally
+				{
+					// close off the connection
+					myConnection.Close();
+				}
 			}
 		}
 
@@ -161,6 +164,7 @@ namespace MoreInfo
 				Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\\Microsoft\\.NETFramework\\AssemblyFolders\\C1StudioASP");
 			// OpenSubKey returns null when the key is absent, and this line then throws.
 			string dir = (string)rk.GetValue(null);
+			rk.Close();
 
 			// find the last slash 
 			// and re-create path to the demo database

@@ -105,9 +105,9 @@ namespace buildSamples
 				p.StartInfo = new ProcessStartInfo(parts[0],parts[1]);
 				p.StartInfo.UseShellExecute = false;
 				p.Start();
-				// Waits at most ten seconds and then moves on, so several devenv processes can run
-				// at the same time if a build takes longer.
-				p.WaitForExit(10000);
+				// Waits for the build to finish, so only one devenv process runs at a time.
+				p.WaitForExit();
+				p.Close();
 
 			}
 

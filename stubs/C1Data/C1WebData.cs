@@ -23,12 +23,12 @@ namespace C1.Web.Data
 			if (master != null) Data = master;
 			else base.Fill();
 		}
-		// The caches that hold this data set keep what was saved.
+		// The application's master copy, when there is one, keeps what was saved; a session's copy
+		// is the page's to save.
 		public override void Update()
 		{
 			base.Update();
 			if (GlobalCache.Holds(DataSetDef)) GlobalCache.SaveChanges(this);
-			if (SessionCache.Holds(this)) SessionCache.SaveData(this);
 		}
 	}
 
@@ -79,7 +79,6 @@ namespace C1.Web.Data
 	public static class SessionCache
 	{
 		static string Name(C1WebDataSet dataSet) { return "session-" + dataSet.WebPage.Session.SessionID + "-" + dataSet.DataSetDef; }
-		internal static bool Holds(C1WebDataSet dataSet) { return CacheFile.Exists(Name(dataSet)); }
 		// Fills the data set from this session's copy; false when there is none.
 		public static bool Fill(C1WebDataSet dataSet)
 		{

@@ -1,3 +1,4 @@
+using System.Diagnostics;
 using System.Text.RegularExpressions;
 using Xunit;
 
@@ -15,6 +16,18 @@ namespace Tests
 			page = page.Click("C1WebGrid1$ctl05$btnMoreInfo");
 			Assert.Contains("<b>Whitfield, Karen</b><br>Sales Manager<hr>", page.Html);
 			Assert.Single(Regex.Matches(page.Html, "#FFCC66"));
+		}
+
+		// The employee's text is shown as text, brackets and ampersands included.
+		[Fact]
+		public void MoreInfoShowsTheNotesAsWritten()
+		{
+			var start = new ProcessStartInfo("sqlite3") { WorkingDirectory = WebPage.Repo };
+			start.ArgumentList.Add("common/WebGridDemo.mdb");
+			start.ArgumentList.Add("UPDATE Employees SET Notes = 'UK & Ireland; write to <peter.osei@example.com>.' WHERE EmployeeID = 4");
+			using (var process = Process.Start(start)) process.WaitForExit();
+			var page = WebPage.Open("/019_MoreInfo/MoreInfo/MoreInfo2.aspx").Click("C1WebGrid1$ctl04$btnMoreInfo");
+			Assert.Contains("<b>Osei, Peter</b><br>Sales Representative<hr><small>UK &amp; Ireland; write to &lt;peter.osei@example.com&gt;.</small>", page.Html);
 		}
 	}
 }

@@ -1,5 +1,6 @@
 using System.Diagnostics;
 using System.IO;
+using System.Text.RegularExpressions;
 using Xunit;
 
 namespace Tests
@@ -7,7 +8,7 @@ namespace Tests
 	public class Part021Tests
 	{
 		// Runs buildSamples under Mono in a new folder holding a.csproj and sub/b.vbproj.
-		static string Run(string arguments, bool withInstallDir = false)
+		static string Run(string arguments, bool withInstallDir = false, string installDir = null)
 		{
 			var folder = Directory.CreateTempSubdirectory().FullName;
 			File.WriteAllText(Path.Combine(folder, "a.csproj"), "");
@@ -18,7 +19,7 @@ namespace Tests
 			start.Environment["MONO_IOMAP"] = "all";
 			start.Environment["MONO_REGISTRY_PATH"] = Path.Combine(WebPage.Repo, "run/registry");
 			start.Environment.Remove("VSINSTALLDIR");
-			if (withInstallDir) start.Environment["VSINSTALLDIR"] = Path.Combine(WebPage.Repo, "stubs/devenv/bin");
+			if (withInstallDir) start.Environment["VSINSTALLDIR"] = installDir ?? Path.Combine(WebPage.Repo, "stubs/devenv/bin");
 			using var process = Process.Start(start);
 			var output = process.StandardOutput.ReadToEnd();
 			process.WaitForExit();
@@ -38,6 +39,18 @@ namespace Tests
 			foreach (var line in new[] { "a.csproj /build debug", "a.csproj /build release", "sub/b.vbproj /build debug", "sub/b.vbproj /build release" })
 				Assert.Contains(line, output);
 			Assert.Equal(4, output.Split("devenv: ").Length - 1);
+		}
+
+		// An IDE whose build takes longer than ten seconds: the next build waits for it.
+		[Fact]
+		public void EachBuildWaitsForThePreviousOne()
+		{
+			var ide = Directory.CreateTempSubdirectory().FullName;
+			var devenv = Path.Combine(ide, "devenv.exe");
+			File.WriteAllText(devenv, "#!/bin/sh\necho started; sleep 11; echo ended\n");
+			File.SetUnixFileMode(devenv, UnixFileMode.UserRead | UnixFileMode.UserWrite | UnixFileMode.UserExecute);
+			var output = Run("debug", withInstallDir: true, installDir: ide);
+			Assert.Equal("started ended started ended", string.Join(" ", Regex.Matches(output, "started|ended")));
 		}
 
 		[Fact]

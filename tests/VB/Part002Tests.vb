@@ -13,6 +13,12 @@ Public Class Part002Tests
 	End Sub
 
 	<Fact>
+	Public Sub APagerLinkAfterTheSessionIsLostReadsTheDataAgain()
+		Dim page = WebPage.Open(Path).InNewSession().PostBack("C1WebGrid1$ctl11$ctl02")
+		Assert.Matches("In Stock</a></td>\s*</tr><tr>\s*<td>21</td><td>Buckwheat Noodles</td>", page.Html)
+	End Sub
+
+	<Fact>
 	Public Sub AHeaderClickSortsByThatColumnAndASecondReversesIt()
 		Dim page = WebPage.Open(Path).PostBack("C1WebGrid1$ctl00$ctl01")
 		Assert.Matches("In Stock</a></td>\s*</tr><tr>\s*<td>4</td><td>Aged Alpine Cheese</td>", page.Html)

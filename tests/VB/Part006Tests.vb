@@ -23,4 +23,10 @@ Public Class Part006Tests
 		Assert.Matches("<a [^>]*>\[ 1 \]</a>&nbsp;<span>Page 2</span>&nbsp;<a [^>]*>\[ 3 \]</a>", page.Html)
 		Assert.Matches("In Stock</a></td>\s*</tr><tr>\s*<td>32</td><td>Salted Cod Loins</td>", page.Html)
 	End Sub
+
+	<Fact>
+	Public Sub AHeaderClickAfterTheSessionIsLostReadsTheDataAgain()
+		Dim page = WebPage.Open(Path).InNewSession().PostBack("C1WebGrid1$ctl00$ctl01")
+		Assert.Matches("In Stock</a></td>\s*</tr><tr>\s*<td>30</td><td>Wild Boar Salami</td>", page.Html)
+	End Sub
 End Class

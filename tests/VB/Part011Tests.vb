@@ -42,7 +42,12 @@ Public Class Part011Tests
 		Dim saved = "SELECT Country, HireDate, ReportsTo FROM Employees WHERE EmployeeID = 9"
 		Assert.Equal("Japan|2004-02-17 00:00:00|1", Query(saved))
 		Assert.EndsWith("Japan; hired: 2/17/2004; reports to: Davolio", Employees(WebPage.Open(Page1).Click("btnRefresh2"))(8))
-		Edit(page, 8, "Canada", "2/16/2004", "(none)").Click("btnUpdate1")
+		page = Edit(page, 8, "Canada", "2/16/2004", "(none)").Click("btnUpdate1")
 		Assert.Equal("Canada|2004-02-16 00:00:00|", Query(saved))
+		' Saved rows are no longer pending: a later Update in this session keeps another session's save.
+		Dim other = Edit(WebPage.Open(Page1), 8, "Japan", "2/17/2004", "Davolio").Click("btnUpdate2")
+		page.Click("btnUpdate1")
+		Assert.Equal("Japan|2004-02-17 00:00:00|1", Query(saved))
+		Edit(other, 8, "Canada", "2/16/2004", "(none)").Click("btnUpdate1")
 	End Sub
 End Class

@@ -16,7 +16,7 @@ Imports Xunit
 Public Class WebPage
 	Public Shared ReadOnly Repo As String = FindRepo(AppContext.BaseDirectory)
 	Private Shared ReadOnly Host As New Lazy(Of Uri)(AddressOf StartHost)
-	Private ReadOnly client As HttpClient
+	Private client As HttpClient
 
 	Public ReadOnly Property Url As Uri
 	Public ReadOnly Property Status As HttpStatusCode
@@ -54,9 +54,19 @@ Public Class WebPage
 
 	''' <summary>Gets a page in a new browser session (path from the host's root).</summary>
 	Public Shared Function Open(path As String) As WebPage
+		Return Send(NewSession(), New HttpRequestMessage(HttpMethod.Get, New Uri(Host.Value, path)))
+	End Function
+
+	''' <summary>This page in a new browser session, as when the server has lost its session.</summary>
+	Public Function InNewSession() As WebPage
+		Dim page = DirectCast(MemberwiseClone(), WebPage)
+		page.client = NewSession()
+		Return page
+	End Function
+
+	Private Shared Function NewSession() As HttpClient
 		Dim handler As New HttpClientHandler() With {.CookieContainer = New CookieContainer()}
-		Dim client As New HttpClient(handler) With {.Timeout = TimeSpan.FromMinutes(5)}
-		Return Send(client, New HttpRequestMessage(HttpMethod.Get, New Uri(Host.Value, path)))
+		Return New HttpClient(handler) With {.Timeout = TimeSpan.FromMinutes(5)}
 	End Function
 
 	''' <summary>Gets another address in the same session, relative to this page.</summary>

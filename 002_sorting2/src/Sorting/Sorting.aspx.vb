@@ -8,7 +8,7 @@ Public Class WebForm1
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Only the first request reads the database. Postbacks rebind from the session copy, so
-        ' edits made to the table later are not seen until a new session.
+        ' edits made to the table later are not seen until a new session (or an expired one).
         If IsPostBack = False Then
 
             ' Place the data in a dataset and save it in memory
@@ -54,7 +54,7 @@ Public Class WebForm1
                 Dim index As Integer
                 ' Only children at positions 0, 2, 4 and so on are visited. Any of these that is
                 ' not a LinkButton is cast to Label.
-                For index = 0 To cell.Controls.Count Step 2
+                For index = 0 To cell.Controls.Count - 1 Step 2
                     Dim child As Object = cell.Controls(index)
 
                     If TypeOf child Is LinkButton Then
@@ -89,6 +89,11 @@ Public Class WebForm1
     Public Sub UpdateDataView()
         ' Retrieve the dataset from memory
         Dim myDataSet As DataSet = CType(Session.Item("MyDataSet"), DataSet)
+        ' An expired session holds no copy: read the database again.
+        If myDataSet Is Nothing Then
+            DataFromSourceToMemory("MyDataSet")
+            myDataSet = CType(Session.Item("MyDataSet"), DataSet)
+        End If
         Dim myDataView As DataView = myDataSet.Tables("MyList").DefaultView
         C1WebGrid1.DataSource = myDataView
         C1WebGrid1.DataBind()
@@ -111,6 +116,7 @@ Public Class WebForm1
         ' path, so "A\B" becomes "A\common\WebGridDemo.mdb".
         Dim regKeySamplePath As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\.NETFramework\AssemblyFolders\C1StudioASP")
         Dim path As String = regKeySamplePath.GetValue(Nothing)
+        regKeySamplePath.Close()
         Dim iPos As Integer = path.LastIndexOf("\")
         path = path.Substring(0, iPos) & "\common\WebGridDemo.mdb"
         Return strConnString & ";" & "Data Source=" & path

@@ -38,6 +38,7 @@ Public Class WebForm1
 		' If the key or its default value is missing, pRegKey or connPath is Nothing and the
 		' following calls throw instead of returning a connection.
 		connPath = CType(pRegKey.GetValue(Nothing), String)
+		pRegKey.Close()
 		indexOfPath = connPath.LastIndexOf("\")
 		' Drops the last path segment and appends the database location, e.g. C:\A\B becomes
 		' C:\A\common\WebGridDemo.mdb. A value with no backslash makes Substring throw.

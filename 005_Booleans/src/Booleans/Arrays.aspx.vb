@@ -132,6 +132,7 @@ Namespace Booleans
 			Dim key As Microsoft.Win32.RegistryKey
 			key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\.NETFramework\AssemblyFolders\C1StudioASP")
 			Dim dataPath As String = CType(key.GetValue(Nothing), String)
+			key.Close()
 			Dim first As Integer = dataPath.LastIndexOf("\")
 			dataPath = dataPath.Substring(0, first) & "\common\WebGridDemo.mdb"
 

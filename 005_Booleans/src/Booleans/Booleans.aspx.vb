@@ -87,6 +87,7 @@ Namespace Booleans
 			key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\.NETFramework\AssemblyFolders\C1StudioASP")
 			' Nothing reads the key's default value, which must be a path string.
 			Dim dataPath As String = CType(key.GetValue(Nothing), String)
+			key.Close()
 			' If there is no backslash, first is -1 and Substring throws.
 			Dim first As Integer = dataPath.LastIndexOf("\")
 			' "C:\A\bin" becomes "C:\A\common\WebGridDemo.mdb". With a trailing backslash,

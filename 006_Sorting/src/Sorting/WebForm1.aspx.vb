@@ -21,7 +21,7 @@ Protected WithEvents C1WebGrid1 As C1.Web.C1WebGrid.C1WebGrid
         ' Put user code to initialize the page here
         If (Not IsPostBack) Then
             ' This must run before UpdateDataView, which reads the same session key. Postbacks
-            ' reuse this copy and do not read the database again.
+            ' reuse this copy and read the database again only when the session has lost it.
             DataFromSourceToMemory("MyDataSet")
             UpdateDataView()
         End If
@@ -55,7 +55,7 @@ Protected WithEvents C1WebGrid1 As C1.Web.C1WebGrid.C1WebGrid
             ' are left as they are.
             Dim cell As TableCell = e.Item.Controls(0)
             Dim i As Integer
-            For i = 0 To cell.Controls.Count Step 2
+            For i = 0 To cell.Controls.Count - 1 Step 2
                 ' Starting from zero, change every other cell
                 Dim obj As Object = cell.Controls(i)
                 If (TypeOf obj Is LinkButton) Then
@@ -284,11 +284,16 @@ Protected WithEvents C1WebGrid1 As C1.Web.C1WebGrid.C1WebGrid
     End Function
 
     ''' <summary>
-    ''' Relies on DataFromSourceToMemory having stored the set under "MyDataSet" in this session.
+    ''' Reads the set that DataFromSourceToMemory stored under "MyDataSet" in this session, and
+    ''' stores it again when the session has expired.
     ''' </summary>
     Public Sub UpdateDataView()
         ' ACTION: update grid contents here
         Dim myDataSet As DataSet = CType(Session("MyDataSet"), DataSet)
+        If myDataSet Is Nothing Then
+            DataFromSourceToMemory("MyDataSet")
+            myDataSet = CType(Session("MyDataSet"), DataSet)
+        End If
 
         ' view table with new sort order
         Dim sortView As DataView = myDataSet.Tables("MyList").DefaultView
@@ -321,6 +326,7 @@ Protected WithEvents C1WebGrid1 As C1.Web.C1WebGrid.C1WebGrid
         ' Reads the key's default value. The last path segment is dropped. Example:
         ' "D:\Studio\bin" becomes "D:\Studio\common\WebGridDemo.mdb".
         strDbPath = CStr(regkey.GetValue(Nothing))
+        regkey.Close()
         Dim idx As Integer = strDbPath.LastIndexOf("\")
         strDbPath = strDbPath.Substring(0, (idx)) & "\common\WebGridDemo.mdb"
 

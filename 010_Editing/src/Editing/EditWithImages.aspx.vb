@@ -169,8 +169,11 @@ Public Class EditWithImages
 
 		' Open and execute the query.
 		objConn.Open()
-		objCmd.ExecuteNonQuery()
-		objConn.Close()
+		Try
+			objCmd.ExecuteNonQuery()
+		Finally
+			objConn.Close()
+		End Try
 
 		' Leave edit mode before rebinding so the row shows its saved values read-only.
 		C1WebGrid1.EditItemIndex = -1
@@ -188,6 +191,7 @@ Public Class EditWithImages
 
         ' Strip "bin" directory from path and point to "data" directory.
         DBPath = CType(decrKey.GetValue(Nothing), String)
+        decrKey.Close()
         Dim len As Integer = DBPath.LastIndexOf("\")
         ' For example "D:\Studio\bin" becomes "D:\Studio\common\WebGridDemo.mdb".
         DBPath = DBPath.Substring(0, len) & "\common\WebGridDemo.mdb"

@@ -145,6 +145,7 @@ Public Class [CustomPaging]
 		Dim ptr As Integer
 		rk = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\.NETFramework\AssemblyFolders\C1StudioASP")
 		dest = CStr(rk.GetValue(Nothing))
+		rk.Close()
 		' The key's default value is a folder path; the part after its last backslash is replaced
 		' with common\WebGridDemo.mdb.
 		ptr = dest.LastIndexOf("\")

@@ -114,6 +114,7 @@ namespace MergeGroup
 			Microsoft.Win32.RegistryKey c1studio_folder = 
 				Microsoft.Win32.Registry.LocalMachine.OpenSubKey(@"SOFTWARE\Microsoft\.NETFramework\AssemblyFolders\C1StudioASP");
 			string seriesPath2 = (string)c1studio_folder.GetValue(null);
+			c1studio_folder.Close();
 			// The last path segment of the key's default value is replaced, so "C:\A\B" becomes
 			// "C:\A\common\WebGridDemo.mdb".
 			int seriesIndex = seriesPath2.LastIndexOf(@"\");
@@ -153,7 +154,7 @@ namespace MergeGroup
 					double convertint = Convert.ToDouble(val);
 					total += convertint;
 				}
-				e.Text = String.Format(System.Globalization.CultureInfo.CurrentUICulture, "{0:C}", total);
+				e.Text = String.Format(System.Globalization.CultureInfo.CurrentCulture, "{0:C}", total);
 			}
 		}
 		#endregion

@@ -84,6 +84,7 @@ Namespace GridCustomizing.GridCustomizing
 
             'Get DbPath registry string
             value = CStr(Key.GetValue(Nothing))
+            Key.Close()
             ' Drops the last segment of the registry path, so C:\A\B becomes
             ' C:\A\common\WebGridDemo.mdb. With no backslash, index is -1 and Substring throws.
             index = value.LastIndexOf("\")

@@ -88,6 +88,7 @@ Public Class WebForm1
                     "SOFTWARE\Microsoft\.NETFramework\AssemblyFolders\C1StudioASP")
         ' Throws if the registry key is absent, because OpenSubKey then returns Nothing.
         Dim strPath As String = CType(rkThisKey.GetValue(Nothing), String)
+        rkThisKey.Close()
         Dim lenght As Integer = strPath.LastIndexOf("\")
         ' Drops the last folder, e.g. "C:\A\bin" becomes "C:\A\common\WebGridDemo.mdb"; with no
         ' backslash, Substring throws.

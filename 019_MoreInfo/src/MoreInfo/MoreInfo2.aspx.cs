@@ -78,17 +78,17 @@ namespace MoreInfo.MoreInfo
 
 		/// <summary>
 		/// Builds the HTML shown beside the grid: bold "lastname, firstname", then the title, a
-		/// rule, and the notes in small type.
+		/// rule, and the notes in small type, each value encoded as text.
 		/// </summary>
 		private string BuildMoreInfoText(OleDbDataReader dr)
 		{
 			System.Text.StringBuilder sb = new System.Text.StringBuilder();
 			sb.Append("<b>");
-			sb.Append(dr["lastname"] + ", " + dr["firstname"]);
+			sb.Append(Server.HtmlEncode(dr["lastname"] + ", " + dr["firstname"]));
 			sb.Append("</b><br>");
-			sb.Append(dr["title"] + "<hr>");
+			sb.Append(Server.HtmlEncode(dr["title"].ToString()) + "<hr>");
 			sb.Append("<small>");
-			sb.Append(dr["notes"]);
+			sb.Append(Server.HtmlEncode(dr["notes"].ToString()));
 			sb.Append("</small>");
 
 			return sb.ToString();
@@ -114,15 +114,18 @@ namespace MoreInfo.MoreInfo
 				string strSQL = "SELECT * FROM Employees WHERE employeeid = " + id.ToString();
 				oDB = new OleDbCommand(strSQL, oConn);
 				oConn.Open();
-				dr = oDB.ExecuteReader();
-				// The result of Read is not checked, so the fields below are read on the
-				// assumption that the key matches exactly one row.
-				dr.Read();
+				try
+				{
+					dr = oDB.ExecuteReader();
+					// An employee that is no longer there shows nothing.
+					MoreInfoC1.Text = dr.Read() ? BuildMoreInfoText(dr) : "";
 
-				MoreInfoC1.Text=BuildMoreInfoText(dr);
-
-				dr.Close();
-				oConn.Close();
+					dr.Close();
+				}
+				finally
+				{
+					oConn.Close();
+				}
 			}
 		}
 
@@ -135,6 +138,7 @@ namespace MoreInfo.MoreInfo
 			int indx;
 			Microsoft.Win32.RegistryKey fKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(@"SOFTWARE\Microsoft\.NETFramework\AssemblyFolders\C1StudioASP");
 			strFolder=fKey.GetValue(null).ToString();
+			fKey.Close();
 			indx=strFolder.LastIndexOf("\\");
 			// Drops the last path segment, so the database is looked for in a "common" folder
 			// beside the one the registry value names rather than inside it.

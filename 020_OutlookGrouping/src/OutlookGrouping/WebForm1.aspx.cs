@@ -59,6 +59,7 @@ namespace OutlookGrouping
 			// example, "X\bin" becomes "X\common\WebGridDemo.mdb".
 			RegistryKey rKey = Registry.LocalMachine.OpenSubKey(@"SOFTWARE\Microsoft\.NETFramework\AssemblyFolders\C1StudioASP");
 			string val = (string)rKey.GetValue(null);
+			rKey.Close();
 			
 			int lastindex = val.LastIndexOf(@"\");
 			val = val.Substring(0, lastindex) + @"\common\WebGridDemo.mdb";

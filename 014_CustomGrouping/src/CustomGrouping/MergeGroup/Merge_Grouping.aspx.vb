@@ -132,6 +132,7 @@ Public Class WebForm1
         Dim keyLocalMachine As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\.NETFramework\AssemblyFolders\C1StudioASP")
         ' Check installation path for this application
         salesPath = CType(keyLocalMachine.GetValue(Nothing), String)
+        keyLocalMachine.Close()
         ' Throws if the key or its default value is missing, or if the value has no backslash.
         ' Example: "D:\Lib\bin" becomes "D:\Lib\common\WebGridDemo.mdb".
         lastIndex = salesPath.LastIndexOf("\")
@@ -168,7 +169,7 @@ Public Class WebForm1
             Next
 
             ' The custom footer total is formatted as currency in the current UI culture.
-            e.Text = String.Format(System.Globalization.CultureInfo.CurrentUICulture, "{0:C}", currentSum)
+            e.Text = String.Format(System.Globalization.CultureInfo.CurrentCulture, "{0:C}", currentSum)
         End If
     End Sub
 

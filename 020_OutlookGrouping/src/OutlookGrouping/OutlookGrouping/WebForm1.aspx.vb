@@ -62,6 +62,7 @@ Public Class WebForm1
 		' A missing registry key leaves key as Nothing, and the next line then throws.
 		key = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\.NETFramework\AssemblyFolders\C1StudioASP")
 		DbPath = CStr(key.GetValue(Nothing))
+		key.Close()
 
 		' Drops the last path segment, so C:\Lib\bin becomes C:\Lib\common\WebGridDemo.mdb; a
 		' value without a backslash makes Substring throw.
