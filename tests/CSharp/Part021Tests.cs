@@ -7,8 +7,9 @@ namespace Tests
 {
 	public class Part021Tests
 	{
-		// Runs buildSamples under Mono in a new folder holding a.csproj and sub/b.vbproj.
-		static string Run(string arguments, bool withInstallDir = false, string installDir = null)
+		// Runs buildSamples under Mono in a new folder holding a.csproj and sub/b.vbproj, with
+		// VSINSTALLDIR set to installDir when one is given.
+		static string Run(string arguments, string installDir = null)
 		{
 			var folder = Directory.CreateTempSubdirectory().FullName;
 			File.WriteAllText(Path.Combine(folder, "a.csproj"), "");
@@ -19,7 +20,7 @@ namespace Tests
 			start.Environment["MONO_IOMAP"] = "all";
 			start.Environment["MONO_REGISTRY_PATH"] = Path.Combine(WebPage.Repo, "run/registry");
 			start.Environment.Remove("VSINSTALLDIR");
-			if (withInstallDir) start.Environment["VSINSTALLDIR"] = installDir ?? Path.Combine(WebPage.Repo, "stubs/devenv/bin");
+			if (installDir != null) start.Environment["VSINSTALLDIR"] = installDir;
 			using var process = Process.Start(start);
 			var output = process.StandardOutput.ReadToEnd();
 			process.WaitForExit();
@@ -35,7 +36,7 @@ namespace Tests
 		[Fact]
 		public void BuildsEveryProjectInEveryConfigurationWithTheIdeOfVsInstallDir()
 		{
-			var output = Run("debug release debug", withInstallDir: true);
+			var output = Run("debug release debug", Path.Combine(WebPage.Repo, "stubs/devenv/bin"));
 			foreach (var line in new[] { "a.csproj /build debug", "a.csproj /build release", "sub/b.vbproj /build debug", "sub/b.vbproj /build release" })
 				Assert.Contains(line, output);
 			Assert.Equal(4, output.Split("devenv: ").Length - 1);
@@ -49,7 +50,7 @@ namespace Tests
 			var devenv = Path.Combine(ide, "devenv.exe");
 			File.WriteAllText(devenv, "#!/bin/sh\necho started; sleep 11; echo ended\n");
 			File.SetUnixFileMode(devenv, UnixFileMode.UserRead | UnixFileMode.UserWrite | UnixFileMode.UserExecute);
-			var output = Run("debug", withInstallDir: true, installDir: ide);
+			var output = Run("debug", ide);
 			Assert.Equal("started ended started ended", string.Join(" ", Regex.Matches(output, "started|ended")));
 		}
 
