@@ -91,10 +91,9 @@ namespace DataLibrary.DataObjects {
 			// The relation name must match the one ProductsRow.GetCategoriesRow uses, or the two
 			// directions would walk different links.
 			C1.Data.C1DataRow[] rows = this._c1DataRow.GetChildRows("Categories - Products");
-			int rowsLength = rows.Length;
 			// An empty child set gives an empty array, not null.
-			ProductsRow[] res = new ProductsRow[checked((uint)rowsLength)];
-			for (int i = 0; i < rowsLength; i++) {
+			ProductsRow[] res = new ProductsRow[rows.Length];
+			for (int i = 0; i < rows.Length; i++) {
 				// Children are wrapped without the Obj name check, since the relation already
 				// fixes their rowset.
 				res[i] = new ProductsRow(rows[i]);
