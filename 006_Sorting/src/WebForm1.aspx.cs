@@ -77,20 +77,20 @@ namespace Sorting
 			C1ListItemType itemType = e.Item.ItemType;
 			if(itemType == C1ListItemType.Pager)
 			{
-				TableCell footerRow = (TableCell)((TableRow)e.Item).Controls[0];
+				TableCell pagerCell = (TableCell)e.Item.Controls[0];
 				// enclose all links within "[ ]"
-				for(int cellContainer = 0; cellContainer < footerRow.Controls.Count; cellContainer+=2)
+				for(int index = 0; index < pagerCell.Controls.Count; index+=2)
 				{
-					Control container = footerRow.Controls[cellContainer];
-					if (container is LinkButton)
+					Control control = pagerCell.Controls[index];
+					if (control is LinkButton)
 					{
-						LinkButton anchor = (LinkButton)container;
+						LinkButton anchor = (LinkButton)control;
 						anchor.Text = "[ " + anchor.Text + " ]";
 					}
 					else
 					{
-						Label lab = (Label)container;
-						lab.Text = "Page " + lab.Text;
+						Label label = (Label)control;
+						label.Text = "Page " + label.Text;
 					}
 				}
 			}
@@ -98,16 +98,16 @@ namespace Sorting
 			if(itemType == C1ListItemType.Header)
 			{
 				// This assumes the header row has one cell per grid column, in the same order.
-				for(int headerCell = 0; headerCell < C1WebGrid1.Columns.Count; headerCell++)
+				for(int i = 0; i < C1WebGrid1.Columns.Count; i++)
 				{
-					TableCell cell = (TableCell)((TableRow)e.Item).Cells[headerCell];
+					TableCell cell = e.Item.Cells[i];
 					// applying the ToolTip only for gridview fields which support it 
-					if (C1WebGrid1.Columns[headerCell].SortExpression != "")
-						cell.ToolTip = "Sort by: " + C1WebGrid1.Columns[headerCell].SortExpression;
+					if (C1WebGrid1.Columns[i].SortExpression != "")
+						cell.ToolTip = "Sort by: " + C1WebGrid1.Columns[i].SortExpression;
 			
 					// This replaces the "Sort by" tooltip with the full current expression, for
 					// example "productname desc".
-					if (IsSortedByThisField(C1WebGrid1.Columns[headerCell].SortExpression))
+					if (IsSortedByThisField(C1WebGrid1.Columns[i].SortExpression))
 					{
 						cell.ToolTip = "Sorted by: " + ViewState["CurrentSortExpression"];
 						Label direction = new Label();
@@ -257,16 +257,16 @@ namespace Sorting
 
 		protected void DataFromSourceToMemory(string strDataSessionName)
 		{
-			DataSet dataPair = PhysicalDataRead();
-			Session[strDataSessionName] = dataPair;
+			DataSet myDataSet = PhysicalDataRead();
+			Session[strDataSessionName] = myDataSet;
 		}
 
 		protected DataSet PhysicalDataRead()
 		{
 			string sqlCmd = "SELECT productid, productname, unitprice, unitsinstock FROM Products";
-			OleDbDataAdapter myCommand = new OleDbDataAdapter(sqlCmd, getConnectionString());
+			OleDbDataAdapter myAdapter = new OleDbDataAdapter(sqlCmd, getConnectionString());
 			DataSet myDataSet = new DataSet();
-			myCommand.Fill(myDataSet, "MyList");
+			myAdapter.Fill(myDataSet, "MyList");
 			return(myDataSet);
 		}
 
@@ -274,14 +274,14 @@ namespace Sorting
 		{
 			// The key must match the one passed in Page_Load, and the table name must match the
 			// one used in Fill.
-			DataSet dataPair = (DataSet)Session["MyDataSet"];
+			DataSet myDataSet = (DataSet)Session["MyDataSet"];
 			// An expired session holds no copy: read the database again.
-			if (dataPair == null)
+			if (myDataSet == null)
 			{
 				DataFromSourceToMemory("MyDataSet");
-				dataPair = (DataSet)Session["MyDataSet"];
+				myDataSet = (DataSet)Session["MyDataSet"];
 			}
-			DataView dataView = dataPair.Tables["MyList"].DefaultView;
+			DataView dataView = myDataSet.Tables["MyList"].DefaultView;
 			dataView.Sort = PrepareSortExpression();
 			C1WebGrid1.DataSource = dataView;
 			C1WebGrid1.DataBind();
@@ -293,7 +293,7 @@ namespace Sorting
 		private string  getConnectionString()
 		{
 			//locate the demo database through the registry
-			string BID = "Provider=Microsoft.Jet.OLEDB.4.0;Password=\"\";User ID=Admin;Mode=Share Deny None;Extended Properties=\"\";Jet OLEDB:System database=\"\";Jet OLEDB:Registry Path=\"\";Jet OLEDB:Database Password=\"\";Jet OLEDB:Engine Type=4;Jet OLEDB:Database Locking Mode=0;Jet OLEDB:Global Partial Bulk Ops=2;Jet OLEDB:Global Bulk Transactions=1;Jet OLEDB:New Database Password=\"\";Jet OLEDB:Create System Database=False;Jet OLEDB:Encrypt Database=False;Jet OLEDB:Don't Copy Locale on Compact=False;Jet OLEDB:Compact Without Replica Repair=False;Jet OLEDB:SFP=False";
+			string connectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Password=\"\";User ID=Admin;Mode=Share Deny None;Extended Properties=\"\";Jet OLEDB:System database=\"\";Jet OLEDB:Registry Path=\"\";Jet OLEDB:Database Password=\"\";Jet OLEDB:Engine Type=4;Jet OLEDB:Database Locking Mode=0;Jet OLEDB:Global Partial Bulk Ops=2;Jet OLEDB:Global Bulk Transactions=1;Jet OLEDB:New Database Password=\"\";Jet OLEDB:Create System Database=False;Jet OLEDB:Encrypt Database=False;Jet OLEDB:Don't Copy Locale on Compact=False;Jet OLEDB:Compact Without Replica Repair=False;Jet OLEDB:SFP=False";
 			RegistryKey prodKey=Registry.LocalMachine.OpenSubKey(@"SOFTWARE\Microsoft\.NETFramework\AssemblyFolders\C1StudioASP");
 			// The key's default value is a path. Its last segment is dropped and
 			// common\WebGridDemo.mdb is appended, so "A\B\bin" becomes
@@ -302,7 +302,7 @@ namespace Sorting
 			prodKey.Close();
 			int iPos = sourcePath.LastIndexOf("\\");
 			sourcePath = sourcePath.Substring(0, iPos) + "\\common\\WebGridDemo.mdb";
-			return BID + ";Data Source=" + sourcePath;
+			return connectionString + ";Data Source=" + sourcePath;
 		}
 		#endregion
 

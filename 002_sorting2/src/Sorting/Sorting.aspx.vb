@@ -63,9 +63,9 @@ Public Class WebForm1
                         ' Page link "3" is shown as "[ 3 ]".
                         pagerButton.Text = "[ " & pagerButton.Text & " ]"
                     Else
-                        Dim text As Label = CType(child, Label)
+                        Dim pageLabel As Label = CType(child, Label)
                         ' The current page label "2" is shown as "Page 2".
-                        text.Text = "Page " & text.Text
+                        pageLabel.Text = "Page " & pageLabel.Text
                     End If
                 Next index
         End Select
@@ -79,10 +79,10 @@ Public Class WebForm1
 
     Protected Function PhysicalDataRead() As DataSet
         Dim strSQL As String = "SELECT productid, productname, unitprice, unitsinstock FROM Products"
-        Dim myCommand As New System.Data.OleDb.OleDbDataAdapter(strSQL, getConnectionString)
+        Dim myAdapter As New System.Data.OleDb.OleDbDataAdapter(strSQL, getConnectionString)
         Dim myDS As New DataSet
         ' The table name "MyList" must match the name UpdateDataView looks up.
-        myCommand.Fill(myDS, "MyList")
+        myAdapter.Fill(myDS, "MyList")
         Return myDS
     End Function
 

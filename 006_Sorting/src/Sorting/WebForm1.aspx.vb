@@ -86,12 +86,12 @@ Protected WithEvents C1WebGrid1 As C1.Web.C1WebGrid.C1WebGrid
                 If (IsSortedByThisField(C1WebGrid1.Columns(i).SortExpression)) Then
                     cell.ToolTip = "Sorted by: " + ViewState("CurrentSortExpression")
                     ' insert label with symbol
-                    Dim l As Label = New Label()
+                    Dim direction As Label = New Label()
                     ' The characters from GetOrderSymbol are meant to be shown as Webdings glyphs.
-                    l.Font.Name = "webdings"
-                    l.Font.Size = FontUnit.XSmall
-                    l.Text = GetOrderSymbol()
-                    cell.Controls.Add(l)
+                    direction.Font.Name = "webdings"
+                    direction.Font.Size = FontUnit.XSmall
+                    direction.Text = GetOrderSymbol()
+                    cell.Controls.Add(direction)
                 End If
 
             Next
@@ -103,15 +103,11 @@ Protected WithEvents C1WebGrid1 As C1.Web.C1WebGrid.C1WebGrid
     ''' "desc,asc". Field names are lower-cased.
     ''' </summary>
     Protected Sub ProcessSortExpression(ByVal strNewSortExpr As String)
-        Dim sep As Char()
-
         Dim strFields As String = ViewState("SortingFields")
-        Dim straOrders As String = ViewState("SortingOrders")
+        Dim strOrders As String = ViewState("SortingOrders")
 
         ' separators
-        Dim sep2(0) As Char
-        sep2(0) = ","
-        sep = sep2
+        Dim sep As Char() = {","c}
 
         ' parses new sort expression
         Dim arrFields As String() = strNewSortExpr.Split(sep)
@@ -136,8 +132,8 @@ Protected WithEvents C1WebGrid1 As C1.Web.C1WebGrid.C1WebGrid
                 strNewSortOrders += "desc" + ","
 
                 ' field name
-                Dim llastdesc As Int32 = field.LastIndexOf(" desc")
-                strNewSortFields += field.Substring(0, llastdesc).Trim + ","
+                Dim lastDesc As Int32 = field.LastIndexOf(" desc")
+                strNewSortFields += field.Substring(0, lastDesc).Trim + ","
             Else
 
                 ' if not - it is "asc"
@@ -148,8 +144,8 @@ Protected WithEvents C1WebGrid1 As C1.Web.C1WebGrid.C1WebGrid
                 Try
                     ' With no " asc", LastIndexOf returns -1 and Substring throws, so the catch
                     ' keeps the whole field.
-                    Dim llastasc As Int32 = field.LastIndexOf(" asc")
-                    strNewSortFields += field.Substring(0, llastasc).Trim + ","
+                    Dim lastAsc As Int32 = field.LastIndexOf(" asc")
+                    strNewSortFields += field.Substring(0, lastAsc).Trim + ","
                 Catch
                     ' field name
                     strNewSortFields += field + ","
@@ -165,9 +161,9 @@ Protected WithEvents C1WebGrid1 As C1.Web.C1WebGrid.C1WebGrid
         strNewSortOrders = strNewSortOrders.Trim(sep)
 
         ' if last sort expression was same as new one and last sort order(s) is(are) not ""
-        If (strFields = strNewSortFields) AndAlso (straOrders <> "") Then
+        If (strFields = strNewSortFields) AndAlso (strOrders <> "") Then
             ' parse sort orders
-            Dim arrOrdersLast As String() = straOrders.Split(sep)
+            Dim arrOrdersLast As String() = strOrders.Split(sep)
 
             ' Clicking the same fields again ignores the orders in the new expression and flips
             ' each stored one. Example: "desc,asc" becomes "asc,desc".
@@ -207,24 +203,14 @@ Protected WithEvents C1WebGrid1 As C1.Web.C1WebGrid.C1WebGrid
 
         Try
             ' parse
-            Dim sep2(0) As Char
-            sep2(0) = ","
-            Dim sep As Char() = sep2
+            Dim sep As Char() = {","c}
             Dim arrSortFields As String() = strSortFields.Split(sep)
             Dim arrSortOrders As String() = strSortOrders.Split(sep)
 
             ' compile sort expression 
             Dim i As Int32
             For i = 0 To arrSortFields.Length - 1
-                Dim arrPartials(4) As String
-
-                arrPartials(0) = strResultSortExpression
-                arrPartials(1) = arrSortFields(i)
-                arrPartials(2) = " "
-                arrPartials(3) = arrSortOrders(i)
-                arrPartials(4) = ","
-
-                strResultSortExpression = String.Concat(arrPartials)
+                strResultSortExpression &= arrSortFields(i) & " " & arrSortOrders(i) & ","
 
             Next
 
@@ -273,12 +259,12 @@ Protected WithEvents C1WebGrid1 As C1.Web.C1WebGrid.C1WebGrid
             "SELECT productid, productname, unitprice, unitsinstock FROM Products"
         ' Connect to the database
         ' uses private function to create connectionstring
-        Dim myConnection As New System.Data.OleDb.OleDbDataAdapter(selectString, getConnectionString)
+        Dim myAdapter As New System.Data.OleDb.OleDbDataAdapter(selectString, getConnectionString)
 
         ' Retrieve the data from the Products table
         Dim myDataSet As New DataSet
         ' Fill opens and closes the connection. The table name "MyList" must match UpdateDataView.
-        myConnection.Fill(myDataSet, "MyList")
+        myAdapter.Fill(myDataSet, "MyList")
 
         Return myDataSet
     End Function
