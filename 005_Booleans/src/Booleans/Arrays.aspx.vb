@@ -22,20 +22,20 @@ Namespace Booleans
 				Dim employeeSQLstring As String = "SELECT employeeid, lastname, firstname, titleofcourtesy, title, reportsto As boss FROM Employees"
 
 				'SQL TO GET TERRITORIES
-				Dim str As New StringBuilder("")
+				Dim sqlBuilder As New StringBuilder("")
 				' The trailing spaces keep the appended fragments apart.
-				str.Append("SELECT et.employeeid, t.territorydescription FROM EmployeeTerritories AS et ")
-				str.Append("INNER JOIN Territories AS t ")
-				str.Append("ON t.territoryid = et.territoryid")
+				sqlBuilder.Append("SELECT et.employeeid, t.territorydescription FROM EmployeeTerritories AS et ")
+				sqlBuilder.Append("INNER JOIN Territories AS t ")
+				sqlBuilder.Append("ON t.territoryid = et.territoryid")
 
 				' create a string for the SQL query
-				Dim territorySQLstring As String = str.ToString
+				Dim territorySQLstring As String = sqlBuilder.ToString
 
 				' create a DataSet DataTable to hold the employees and the territories
 				Dim ds As New DataSet
 
 				' create the OleDbConnection objects
-				Dim conn As OleDbConnection = getConnectionString()
+				Dim conn As OleDbConnection = getConnection()
 
 				' get the employees from the database and put in the employees DataTable
 				Dim da As New OleDbDataAdapter(employeeSQLstring, conn)
@@ -53,10 +53,10 @@ Namespace Booleans
 				Dim childColumn As DataColumn = ds.Tables("TerritoriesTable").Columns("employeeid")
 
 				' create a DataRelation between the EmployeesTable and the TerritoriesTable
-				Dim dr As New DataRelation("EmployeesAndTerritories", parentColumn, childColumn)
+				Dim relation As New DataRelation("EmployeesAndTerritories", parentColumn, childColumn)
 
 				' add the DataRelation to the DataSet Relations collection
-				ds.Relations.Add(dr)
+				ds.Relations.Add(relation)
 
 				' databind the C1WebGrid to the DataSet EmployeesTable
 				C1WebGrid1.DataSource = ds.Tables("EmployeesTable")
@@ -123,7 +123,7 @@ Namespace Booleans
 
 		End Function
 
-		Private Function getConnectionString() As System.Data.OleDb.OleDbConnection
+		Private Function getConnection() As System.Data.OleDb.OleDbConnection
 			' set the OLE DB connection string
 			Dim conString As String = "Provider=Microsoft.Jet.OLEDB.4.0;Password="""";User ID=Admin;Mode=Share Deny None;Extended Properties="""";Jet OLEDB:System database="""";Jet OLEDB:Registry Path="""";Jet OLEDB:Database Password="""";Jet OLEDB:Engine Type=4;Jet OLEDB:Database Locking Mode=0;Jet OLEDB:Global Partial Bulk Ops=2;Jet OLEDB:Global Bulk Transactions=1;Jet OLEDB:New Database Password="""";Jet OLEDB:Create System Database=False;Jet OLEDB:Encrypt Database=False;Jet OLEDB:Don't Copy Locale on Compact=False;Jet OLEDB:Compact Without Replica Repair=False;Jet OLEDB:SFP=False"
 
@@ -133,8 +133,8 @@ Namespace Booleans
 			key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\.NETFramework\AssemblyFolders\C1StudioASP")
 			Dim dataPath As String = CType(key.GetValue(Nothing), String)
 			key.Close()
-			Dim first As Integer = dataPath.LastIndexOf("\")
-			dataPath = dataPath.Substring(0, first) & "\common\WebGridDemo.mdb"
+			Dim lastSlash As Integer = dataPath.LastIndexOf("\")
+			dataPath = dataPath.Substring(0, lastSlash) & "\common\WebGridDemo.mdb"
 
 			' return the connection
 			Return New System.Data.OleDb.OleDbConnection(conString & ";" & "Data Source=" & dataPath)

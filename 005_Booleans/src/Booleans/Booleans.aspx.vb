@@ -20,7 +20,7 @@ Namespace Booleans
 			If (Not Page.IsPostBack) Then
 
 				'get the database connection
-				Dim conn As System.Data.OleDb.OleDbConnection = Me.getConnectionString
+				Dim conn As System.Data.OleDb.OleDbConnection = Me.getConnection
 
 				' The grid sees ReportsTo as the column boss, so anything bound to boss depends on
 				' this alias.
@@ -76,7 +76,7 @@ Namespace Booleans
 			End If
 		End Function
 
-		Private Function getConnectionString() As System.Data.OleDb.OleDbConnection
+		Private Function getConnection() As System.Data.OleDb.OleDbConnection
 			' set the OLE DB connection string
 			Dim conString As String = "Provider=Microsoft.Jet.OLEDB.4.0;Password="""";User ID=Admin;Mode=Share Deny None;Extended Properties="""";Jet OLEDB:System database="""";Jet OLEDB:Registry Path="""";Jet OLEDB:Database Password="""";Jet OLEDB:Engine Type=4;Jet OLEDB:Database Locking Mode=0;Jet OLEDB:Global Partial Bulk Ops=2;Jet OLEDB:Global Bulk Transactions=1;Jet OLEDB:New Database Password="""";Jet OLEDB:Create System Database=False;Jet OLEDB:Encrypt Database=False;Jet OLEDB:Don't Copy Locale on Compact=False;Jet OLEDB:Compact Without Replica Repair=False;Jet OLEDB:SFP=False"
 
@@ -88,11 +88,11 @@ Namespace Booleans
 			' Nothing reads the key's default value, which must be a path string.
 			Dim dataPath As String = CType(key.GetValue(Nothing), String)
 			key.Close()
-			' If there is no backslash, first is -1 and Substring throws.
-			Dim first As Integer = dataPath.LastIndexOf("\")
+			' If there is no backslash, lastSlash is -1 and Substring throws.
+			Dim lastSlash As Integer = dataPath.LastIndexOf("\")
 			' "C:\A\bin" becomes "C:\A\common\WebGridDemo.mdb". With a trailing backslash,
 			' "C:\A\bin\" becomes "C:\A\bin\common\WebGridDemo.mdb".
-			dataPath = dataPath.Substring(0, first) & "\common\WebGridDemo.mdb"
+			dataPath = dataPath.Substring(0, lastSlash) & "\common\WebGridDemo.mdb"
 
 			' return the connection
 			Return New System.Data.OleDb.OleDbConnection(conString & ";" & "Data Source=" & dataPath)
