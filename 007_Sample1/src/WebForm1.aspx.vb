@@ -107,12 +107,11 @@ Public Class WebForm1
     Private Sub c1miAddItems_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles c1miAddItems.Click
         ' Add items to parent menu
         Dim mi1 As C1MenuItem = DirectCast(sender, C1MenuItem)
-        ' Converting through Object makes this a runtime cast, which throws InvalidCastException
-        ' if the parent is not a C1MenuBase.
-        Dim p1 As C1MenuBase = CType(CObj(mi1.Parent), C1MenuBase)
-        p1.AddItem("New item 0.1")
-        p1.AddItem("New item 0.2")
-        p1.AddItem("New item 0.3")
+        ' The cast throws InvalidCastException if the parent is not a C1MenuBase.
+        Dim parentMenu As C1MenuBase = CType(mi1.Parent, C1MenuBase)
+        parentMenu.AddItem("New item 0.1")
+        parentMenu.AddItem("New item 0.2")
+        parentMenu.AddItem("New item 0.3")
     End Sub
 
 End Class
