@@ -129,7 +129,7 @@ Public Class WebForm1
         ddlCategory.Items.Clear()
         Dim cat As C1.Data.C1DataRow
         Dim catName As String
-        Dim x, templ, n As Integer
+        Dim x, n As Integer
         ' Iterate through the DataView
         For Each cat In c1WebCategoriesDataSet.TableViews("Categories").Rows
             catName = cat("CategoryName")
@@ -154,12 +154,12 @@ Public Class WebForm1
         ' Bind the DataGrid
         BindGrid()
         ' Bind the DropDownList
-        Dim ddList As System.Web.UI.WebControls.DropDownList = CType(CType(DataGrid1.Items(e.Item.ItemIndex), System.Web.UI.WebControls.TableRow).Cells(4).Controls(1), System.Web.UI.WebControls.DropDownList)
+        Dim ddList As System.Web.UI.WebControls.DropDownList = CType(DataGrid1.Items(e.Item.ItemIndex).Cells(4).Controls(1), System.Web.UI.WebControls.DropDownList)
         Dim catName As String
         Dim currentIndex, n As Integer
         ' Update the drop down list
         ddList.Items.Clear()
-        Dim xx As Integer
+        Dim itemIndex As Integer
         For Each cat In c1WebCategoriesDataSet.TableViews("Categories").Rows
             catName = cat("CategoryName")
             ' Find the proper location to insert the row (alphabetically)
@@ -179,9 +179,9 @@ Public Class WebForm1
         ' no value matches, the selection stays at the list's default.
         CategoryID = FindRow(e)("CategoryID").ToString
 
-        For xx = 0 To ddList.Items.Count - 1
-            If String.Compare(ddList.Items(xx).Value, CategoryID) = 0 Then
-                ddList.SelectedIndex = xx
+        For itemIndex = 0 To ddList.Items.Count - 1
+            If String.Compare(ddList.Items(itemIndex).Value, CategoryID) = 0 Then
+                ddList.SelectedIndex = itemIndex
                 Exit For
             End If
         Next
@@ -195,11 +195,11 @@ Public Class WebForm1
     ''' </summary>
     Private Function FindRow(ByVal e As System.Web.UI.WebControls.DataGridCommandEventArgs) As C1.Data.C1DataRow
         ' Figure out which row was edited
-        Dim ID As Integer = DataGrid1.DataKeys(e.Item.ItemIndex)
+        Dim productID As Integer = DataGrid1.DataKeys(e.Item.ItemIndex)
         Dim row As C1.Data.C1DataRow
         ' Find the correct row
         For Each row In c1WebProductsDataSet.TableViews("ProductsCategories").Rows
-            If CInt(row("ProductID")) = ID Then
+            If CInt(row("ProductID")) = productID Then
                 Return row
             End If
         Next
@@ -216,7 +216,7 @@ Public Class WebForm1
         Dim row As C1.Data.C1DataRow = FindRow(e)
         ' Get all the row's new values
         row("ProductName") = CType(e.Item.Cells(3).Controls(0), System.Web.UI.WebControls.TextBox).Text
-        row("CategoryID") = Integer.Parse(CType(CType(e.Item.Cells(4).Controls(1), System.Web.UI.WebControls.DropDownList).SelectedItem.Value, String))
+        row("CategoryID") = Integer.Parse(CType(e.Item.Cells(4).Controls(1), System.Web.UI.WebControls.DropDownList).SelectedItem.Value)
         row("QuantityPerUnit") = CType(e.Item.Cells(5).Controls(0), System.Web.UI.WebControls.TextBox).Text
         row("UnitPrice") = Decimal.Parse(CType(e.Item.Cells(6).Controls(0), System.Web.UI.WebControls.TextBox).Text)
         row("UnitsInStock") = Short.Parse(CType(e.Item.Cells(7).Controls(0), System.Web.UI.WebControls.TextBox).Text)
@@ -256,13 +256,13 @@ Public Class WebForm1
             Dim view As C1.Data.C1DataView = c1WebProductsDataSet.TableViews("ProductsCategories")
             Dim row As C1.Data.C1DataRow = view.AddNew()
             row("ProductName") = txtProductName.Text
-            row("CategoryID") = Integer.Parse(CType(ddlCategory.SelectedItem.Value, String))
+            row("CategoryID") = Integer.Parse(ddlCategory.SelectedItem.Value)
             row("QuantityPerUnit") = txtQuantityPerUnit.Text
             row("UnitPrice") = Decimal.Parse(txtUnitPrice.Text)
             row("UnitsInStock") = Short.Parse(txtUnitsInStock.Text)
             ' Boolean.Parse reads the item text, so the texts must be "True" or "False" in any
             ' letter case.
-            row("Discontinued") = Boolean.Parse(CType(ddlDiscontinued.SelectedItem.Text, String))
+            row("Discontinued") = Boolean.Parse(ddlDiscontinued.SelectedItem.Text)
             row.EndEdit()
             ' Save the changes to the cache
             C1.Web.Data.GlobalCache.SaveChanges(c1WebProductsDataSet)
