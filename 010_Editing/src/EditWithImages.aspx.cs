@@ -72,7 +72,7 @@ namespace Editing
 			string				strSQL = "SELECT employeeid, titleofcourtesy, firstname, lastname, " +
 				"hiredate, title, notes, country FROM Employees";
 		   
-			OleDbConnection		objConn  = getConnectionString();
+			OleDbConnection		objConn  = getConnection();
 			OleDbDataAdapter	objDA = new OleDbDataAdapter(strSQL, objConn);
 			DataSet				ds = new DataSet();
 		   
@@ -148,14 +148,14 @@ namespace Editing
 			sbSQL.Append("hiredate=@dHireDate, firstname=@sFirstName, lastname=@sLastName ");
 			sbSQL.Append("WHERE employeeid=@nEmpID");
 
-  			OleDbConnection		objConn  = getConnectionString();
+  			OleDbConnection		objConn  = getConnection();
 			OleDbCommand		objCmd = new OleDbCommand(sbSQL.ToString(), objConn);
 			OleDbParameter		paramPos = new OleDbParameter("@sPosition", OleDbType.VarChar, 30);
 			OleDbParameter		paramCountry = new OleDbParameter("@sCountry", OleDbType.VarChar, 15);
 			OleDbParameter		paramTitle = new OleDbParameter("@sTitle", OleDbType.VarChar, 25);
 			OleDbParameter		paramNotes = new OleDbParameter("@sNotes", OleDbType.VarChar);
 			OleDbParameter		paramDate = new OleDbParameter("@dHireDate", OleDbType.Date);
-			OleDbParameter		paramFNmae = new OleDbParameter("@sFirstName", OleDbType.VarChar, 10);
+			OleDbParameter		paramFName = new OleDbParameter("@sFirstName", OleDbType.VarChar, 10);
 			OleDbParameter		paramLName = new OleDbParameter("@sLastName", OleDbType.VarChar, 20);
 			OleDbParameter		paramEmplID = new OleDbParameter("@nEmpID", SqlDbType.Int);			
 			
@@ -181,9 +181,9 @@ namespace Editing
 			paramDate.Value = cHireDate.SelectedDate;
 			objCmd.Parameters.Add(paramDate);
 
-			paramFNmae.Direction = ParameterDirection.Input;
-			paramFNmae.Value = txtFName.Text;
-			objCmd.Parameters.Add(paramFNmae);
+			paramFName.Direction = ParameterDirection.Input;
+			paramFName.Value = txtFName.Text;
+			objCmd.Parameters.Add(paramFName);
 			
 			paramLName.Direction = ParameterDirection.Input;
 			paramLName.Value = txtLName.Text;
@@ -215,7 +215,7 @@ namespace Editing
 		/// <summary>
 		/// Get the connection to the Access database.
 		/// </summary>
-		private OleDbConnection getConnectionString()
+		private OleDbConnection getConnection()
 		{
 			const string sJetConStr = "Provider=Microsoft.Jet.OLEDB.4.0;Password=\"\";User ID=Admin;Mode=Share Deny None;Extended Properties=\"\";Jet OLEDB:System database=\"\";Jet OLEDB:Registry Path=\"\";Jet OLEDB:Database Password=\"\";Jet OLEDB:Engine Type=4;Jet OLEDB:Database Locking Mode=0;Jet OLEDB:Global Partial Bulk Ops=2;Jet OLEDB:Global Bulk Transactions=1;Jet OLEDB:New Database Password=\"\";Jet OLEDB:Create System Database=False;Jet OLEDB:Encrypt Database=False;Jet OLEDB:Don't Copy Locale on Compact=False;Jet OLEDB:Compact Without Replica Repair=False;Jet OLEDB:SFP=False" ; 
 			RegistryKey key;

@@ -56,7 +56,7 @@ Public Class EditWithImages
     Private Sub UpdateView()
 		' The table is read fresh on every bind, so a saved update shows on the next rebind.
 		Dim sSQL As String = "SELECT employeeid, titleofcourtesy, firstname, lastname, hiredate, title, notes, country FROM Employees"
-		Dim oConn As OleDb.OleDbConnection = getConnectionString()
+		Dim oConn As OleDb.OleDbConnection = getConnection()
 		Dim oCmd As OleDb.OleDbDataAdapter = New OleDb.OleDbDataAdapter(sSQL, oConn)
 		Dim oDs As DataSet = New DataSet()
 		oCmd.Fill(oDs, "MyTable")
@@ -110,8 +110,8 @@ Public Class EditWithImages
 		Dim oFirstName As TextBox = CType(e.Item.FindControl("txtFirstName"), TextBox)
 		Dim oLastName As TextBox = CType(e.Item.FindControl("txtLastName"), TextBox)
 		Dim oNotes As TextBox = CType(e.Item.FindControl("txtNotes"), TextBox)
-		Dim oDate As System.Web.UI.WebControls.Calendar = CType(CType(e.Item.FindControl("cHireDate"), Calendar), System.Web.UI.WebControls.Calendar)
-		Dim oddTitles As System.Web.UI.WebControls.DropDownList = CType(CType(e.Item.FindControl("ddTitles"), DropDownList), System.Web.UI.WebControls.DropDownList)
+		Dim oDate As System.Web.UI.WebControls.Calendar = CType(e.Item.FindControl("cHireDate"), Calendar)
+		Dim oddTitles As System.Web.UI.WebControls.DropDownList = CType(e.Item.FindControl("ddTitles"), DropDownList)
 
 		Dim strSQL As System.Text.StringBuilder = New System.Text.StringBuilder("")
 		strSQL.Append("UPDATE Employees SET ")
@@ -121,7 +121,7 @@ Public Class EditWithImages
 		strSQL.Append("hiredate=@dHireDate, firstname=@sFirstName, lastname=@sLastName ")
 		strSQL.Append("WHERE employeeid=@nEmpID")
 
-		Dim objConn As OleDb.OleDbConnection = getConnectionString()
+		Dim objConn As OleDb.OleDbConnection = getConnection()
 
 		Dim objCmd As OleDb.OleDbCommand = New OleDb.OleDbCommand(strSQL.ToString, objConn)
 
@@ -161,11 +161,11 @@ Public Class EditWithImages
 		LastNameParam.Value = oLastName.Text
 		objCmd.Parameters.Add(LastNameParam)
 
-		Dim objnEmpIDParam As OleDb.OleDbParameter = New OleDb.OleDbParameter("@nEmpID", CObj(SqlDbType.Int))
-		objnEmpIDParam.Direction = ParameterDirection.Input
+		Dim EmpIDParam As OleDb.OleDbParameter = New OleDb.OleDbParameter("@nEmpID", SqlDbType.Int)
+		EmpIDParam.Direction = ParameterDirection.Input
 		' DataKeys uses the same page-relative index as the edited item.
-		objnEmpIDParam.Value = C1WebGrid1.DataKeys(e.Item.ItemIndex)
-		objCmd.Parameters.Add(objnEmpIDParam)
+		EmpIDParam.Value = C1WebGrid1.DataKeys(e.Item.ItemIndex)
+		objCmd.Parameters.Add(EmpIDParam)
 
 		' Open and execute the query.
 		objConn.Open()
@@ -182,19 +182,19 @@ Public Class EditWithImages
     End Sub
 
 
-    Private Function getConnectionString() As OleDb.OleDbConnection
+    Private Function getConnection() As OleDb.OleDbConnection
         ' Specify how to connect to the database.
         Dim DBPath As String
 
         ' The default value of this key is taken as a folder ending in "bin".
-        Dim decrKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\.NETFramework\AssemblyFolders\C1StudioASP")
+        Dim regKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\.NETFramework\AssemblyFolders\C1StudioASP")
 
         ' Strip "bin" directory from path and point to "data" directory.
-        DBPath = CType(decrKey.GetValue(Nothing), String)
-        decrKey.Close()
-        Dim len As Integer = DBPath.LastIndexOf("\")
+        DBPath = CType(regKey.GetValue(Nothing), String)
+        regKey.Close()
+        Dim lastSlash As Integer = DBPath.LastIndexOf("\")
         ' For example "D:\Studio\bin" becomes "D:\Studio\common\WebGridDemo.mdb".
-        DBPath = DBPath.Substring(0, len) & "\common\WebGridDemo.mdb"
+        DBPath = DBPath.Substring(0, lastSlash) & "\common\WebGridDemo.mdb"
 
         Dim strConn As String
         strConn = "Provider=Microsoft.Jet.OLEDB.4.0;Password=""""" _
