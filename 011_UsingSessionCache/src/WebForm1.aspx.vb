@@ -57,10 +57,10 @@ Public Class WebForm1
                 Dim photoBytes() As Byte = CType(row("Photo"), Byte())
                 ' Drops the 78-byte header, so a 1000-byte field gives a 922-byte image. A field
                 ' shorter than 78 bytes gives a negative length and throws.
-                Dim bytes2() As Byte = CType(System.Array.CreateInstance(GetType(Byte), photoBytes.Length - 78), Byte())
-                Array.Copy(photoBytes, 78, bytes2, 0, photoBytes.Length - 78)
+                Dim imageBytes() As Byte = CType(System.Array.CreateInstance(GetType(Byte), photoBytes.Length - 78), Byte())
+                Array.Copy(photoBytes, 78, imageBytes, 0, photoBytes.Length - 78)
 
-                Response.BinaryWrite(bytes2)
+                Response.BinaryWrite(imageBytes)
             End If
             Response.End()
         Else
@@ -108,26 +108,26 @@ Public Class WebForm1
         ' Updates the employee:
         Dim row As C1DataRow = rows.Find(employeeID)
         row("Country") = CType(e.Item.FindControl("txtCountry"), System.Web.UI.WebControls.TextBox).Text
-        Dim hd As String = CType(e.Item.FindControl("txtHireDate"), System.Web.UI.WebControls.TextBox).Text
+        Dim hireDate As String = CType(e.Item.FindControl("txtHireDate"), System.Web.UI.WebControls.TextBox).Text
         ' Text that DateTime.Parse cannot read throws here.
-        row("HireDate") = DateTime.Parse(hd)
+        row("HireDate") = DateTime.Parse(hireDate)
 
 
         ' find ReportsTo ID based on name
-        Dim s As String = CType(e.Item.FindControl("txtReportsTo"), System.Web.UI.WebControls.TextBox).Text
+        Dim reportsToName As String = CType(e.Item.FindControl("txtReportsTo"), System.Web.UI.WebControls.TextBox).Text
         ' If no last name matches, ReportsTo stays DBNull (no manager). With duplicate last names,
         ' the first row in the collection wins.
-        Dim o As Object = DBNull.Value
-        If Not s Is Nothing Then
-            For Each row2 As C1DataRow In rows
-                If TypeOf row2("LastName") Is String AndAlso _
-                        String.Compare(CType(row2("LastName"), String), s, True) = 0 Then
-                    o = row2("EmployeeID")
+        Dim reportsToID As Object = DBNull.Value
+        If Not reportsToName Is Nothing Then
+            For Each candidate As C1DataRow In rows
+                If TypeOf candidate("LastName") Is String AndAlso _
+                        String.Compare(CType(candidate("LastName"), String), reportsToName, True) = 0 Then
+                    reportsToID = candidate("EmployeeID")
                     Exit For
                 End If
             Next
         End If
-        row("ReportsTo") = o
+        row("ReportsTo") = reportsToID
         row.EndEdit()
         ' Edits are kept only in the session cache until Update writes them to the database.
         SessionCache.SaveData(Me.C1WebEmployeesDataSet)
