@@ -57,7 +57,7 @@ namespace CustomPaging
 		public void SetVirtualItemCount()
 		{
 			// get product count from database
-			OleDbConnection connection = getConnectionString();
+			OleDbConnection connection = getConnection();
 			string query = "SELECT COUNT(*) FROM products";
 			OleDbCommand command = new OleDbCommand(query, connection);
 			connection.Open();
@@ -75,7 +75,7 @@ namespace CustomPaging
 			int startProduct = pageSize * nPageIndex;
 
 			// query to get requested page
-			OleDbConnection	connection	= getConnectionString();
+			OleDbConnection	connection	= getConnection();
 			// With a page size of 10 and page index 2, startProduct is 20 and the query returns up
 			// to 10 rows whose productid is above 20.
 			string query = "SELECT TOP " + pageSize + " productid, productname, quantityperunit, unitsinstock FROM products WHERE productid >" + startProduct;
@@ -133,10 +133,10 @@ namespace CustomPaging
 		#endregion
 
 		#region ** customization
-		private OleDbConnection getConnectionString()
+		private OleDbConnection getConnection()
 		{
 			// get path from registry
-			string str = @"Provider=Microsoft.Jet.OLEDB.4.0;"
+			string connStr = @"Provider=Microsoft.Jet.OLEDB.4.0;"
 				+ @"Password="""";"
 				+ @"User ID=Admin;"
 				+ @"Mode=Share Deny None;"
@@ -159,11 +159,11 @@ namespace CustomPaging
 			regkey.Close();
 			// The last folder of the key's default value is replaced, so a value of A\B becomes
 			// A\common\WebGridDemo.mdb.
-			int p = path.LastIndexOf(@"\");
-			path = path.Substring(0, p) + @"\common\WebGridDemo.mdb";
+			int lastSlash = path.LastIndexOf(@"\");
+			path = path.Substring(0, lastSlash) + @"\common\WebGridDemo.mdb";
 			
 			// build connection
-			OleDbConnection connection = new OleDbConnection(str + ";Data Source=" + path);
+			OleDbConnection connection = new OleDbConnection(connStr + ";Data Source=" + path);
 
 			// done
 			return connection;

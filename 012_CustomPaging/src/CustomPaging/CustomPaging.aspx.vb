@@ -53,7 +53,7 @@ Public Class [CustomPaging]
 	''' Set the VirtualItemCount Property
 	''' </summary>
 	Public Sub SetVirtualItemCount()
-		Dim conn As OleDbConnection = getConnectionString()
+		Dim conn As OleDbConnection = getConnection()
 		Dim sql As String = "SELECT COUNT(*) FROM products"
 		Dim cmd As OleDbCommand = New OleDbCommand(sql, conn)
 		conn.Open()
@@ -73,7 +73,7 @@ Public Class [CustomPaging]
 		' Example: PageSize 10 and page index 2 give rowOffset 20, so the query returns up to 10
 		' rows with productid greater than 20.
 		Dim rowOffset As Integer = nPageSize * nPageIndex
-		Dim conn As OleDbConnection = getConnectionString()
+		Dim conn As OleDbConnection = getConnection()
 		Dim sql As String = "SELECT TOP " + nPageSize.ToString() + " " + "productid, productname, quantityperunit, unitsinstock " + _
 			"FROM products " + _
 			"WHERE productid >" + rowOffset.ToString()
@@ -115,11 +115,11 @@ Public Class [CustomPaging]
 				' and any other control is cast to Label, so 3 becomes "Page 3".
 				For i As Integer = 0 To pagerCell.Controls.Count Step 2
 					If TypeOf pagerCell.Controls(i) Is LinkButton Then
-						Dim LB As LinkButton = CType(pagerCell.Controls(i), LinkButton)
-						LB.Text = "[ " & LB.Text & " ]"
+						Dim link As LinkButton = CType(pagerCell.Controls(i), LinkButton)
+						link.Text = "[ " & link.Text & " ]"
 					Else
-						Dim LBL As Label = CType(pagerCell.Controls(i), Label)
-						LBL.Text = "Page " & LBL.Text
+						Dim pageLabel As Label = CType(pagerCell.Controls(i), Label)
+						pageLabel.Text = "Page " & pageLabel.Text
 					End If
 				Next i
 		End Select
@@ -129,7 +129,7 @@ Public Class [CustomPaging]
 
 #Region "Utility Methods"
 
-	Private Function getConnectionString() As OleDbConnection
+	Private Function getConnection() As OleDbConnection
 		'' JET engine connection string: This will not provide true paging
 		Dim strConnect As String = "Provider=Microsoft.Jet.OLEDB.4.0;Password=""""" + _
 			";User ID=Admin;Mode=Share Deny None" + _
@@ -140,18 +140,18 @@ Public Class [CustomPaging]
 			";Jet OLEDB:New Database Password="""";Jet OLEDB:Create System Database=False" + _
 			";Jet OLEDB:Encrypt Database=False;Jet OLEDB:Don't Copy Locale on Compact=False" + _
 			";Jet OLEDB:Compact Without Replica Repair=False;Jet OLEDB:SFP=False"
-		Dim dest As String
-		Dim rk As RegistryKey
-		Dim ptr As Integer
-		rk = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\.NETFramework\AssemblyFolders\C1StudioASP")
-		dest = CStr(rk.GetValue(Nothing))
-		rk.Close()
+		Dim dbPath As String
+		Dim key As RegistryKey
+		Dim lastSlash As Integer
+		key = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\.NETFramework\AssemblyFolders\C1StudioASP")
+		dbPath = CStr(key.GetValue(Nothing))
+		key.Close()
 		' The key's default value is a folder path; the part after its last backslash is replaced
 		' with common\WebGridDemo.mdb.
-		ptr = dest.LastIndexOf("\")
-		dest = dest.Substring(0, ptr) + "\common\WebGridDemo.mdb"
+		lastSlash = dbPath.LastIndexOf("\")
+		dbPath = dbPath.Substring(0, lastSlash) + "\common\WebGridDemo.mdb"
 		' Each call returns a new, unopened connection that the caller opens and closes.
-		Return New OleDbConnection(strConnect + ";" + "Data Source=" + dest)
+		Return New OleDbConnection(strConnect + ";" + "Data Source=" + dbPath)
 	End Function
 
 #End Region
