@@ -37,10 +37,10 @@ Public Class WebForm1
 			Dim dt As New DataTable("SouthWind Products")
 			' Columns added by name alone are typed String, so prices are stored as text and
 			' "87" sorts after "632".
-			dt.Columns.Add("ItemName".ToString)
-			dt.Columns.Add("ItemNumber".ToString)
-			dt.Columns.Add("ItemPrice".ToString)
-			dt.Columns.Add("ItemNotes".ToString)
+			dt.Columns.Add("ItemName")
+			dt.Columns.Add("ItemNumber")
+			dt.Columns.Add("ItemPrice")
+			dt.Columns.Add("ItemNotes")
 
 			' Values must follow the column order above: name, code, price, notes.
 			dt.Rows.Add(New Object() {"Open Water Diving Course", "C-BASIC", 123, _
