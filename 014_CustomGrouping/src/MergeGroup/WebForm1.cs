@@ -52,33 +52,33 @@ namespace MergeGroup
 		{
 			// Column 0 is taken as the category column. The Summary and Custom views later reuse
 			// this variable for ProductSales.
-			C1.Web.C1WebGrid.C1Column firstColumn = C1WebGrid1.Columns[0];
+			C1.Web.C1WebGrid.C1Column col = C1WebGrid1.Columns[0];
 
 			switch (_rblView.SelectedItem.Text)
 			{
 				case "Traditional":
-					firstColumn.Visible = true;
-					firstColumn.RowMerge = RowMergeEnum.None;
-					firstColumn.GroupInfo.Position = GroupPositionEnum.None;
+					col.Visible = true;
+					col.RowMerge = RowMergeEnum.None;
+					col.GroupInfo.Position = GroupPositionEnum.None;
 					break;
 				case "Summary":
-					firstColumn.Visible = false;
-					firstColumn.RowMerge = RowMergeEnum.None;
-					firstColumn.GroupInfo.Position = GroupPositionEnum.Header;
-					firstColumn.GroupInfo.HeaderText = "Total for <i>{0}</i>";
-					firstColumn.GroupInfo.FooterText = "";
+					col.Visible = false;
+					col.RowMerge = RowMergeEnum.None;
+					col.GroupInfo.Position = GroupPositionEnum.Header;
+					col.GroupInfo.HeaderText = "Total for <i>{0}</i>";
+					col.GroupInfo.FooterText = "";
 					C1WebGrid1.GroupIndent = new Unit("15px");
-					firstColumn = C1WebGrid1.Columns.ColumnByName("ProductSales");
-					firstColumn.Aggregate = AggregateEnum.Sum;
+					col = C1WebGrid1.Columns.ColumnByName("ProductSales");
+					col.Aggregate = AggregateEnum.Sum;
 					break;
 				case "Custom":
-					firstColumn.Visible = false;
-					firstColumn.RowMerge = RowMergeEnum.None;
-					firstColumn.GroupInfo.Position = GroupPositionEnum.FooterInHeader;
-					firstColumn.GroupInfo.HeaderText = "Custom";
-					firstColumn.GroupInfo.FooterText = "Custom";
-					firstColumn = C1WebGrid1.Columns.ColumnByName("ProductSales");
-					firstColumn.Aggregate = AggregateEnum.Custom;
+					col.Visible = false;
+					col.RowMerge = RowMergeEnum.None;
+					col.GroupInfo.Position = GroupPositionEnum.FooterInHeader;
+					col.GroupInfo.HeaderText = "Custom";
+					col.GroupInfo.FooterText = "Custom";
+					col = C1WebGrid1.Columns.ColumnByName("ProductSales");
+					col.Aggregate = AggregateEnum.Custom;
 					C1WebGrid1.GroupIndent = new Unit("15px");
 					break;
 			}
@@ -90,11 +90,11 @@ namespace MergeGroup
 
 		private void BindGrid()
 		{
-			OleDbConnection Connection = getConnection();
+			OleDbConnection connection = getConnection();
 			// Sorting by CategoryName first keeps each category's rows adjacent, since a group is
 			// reported as one start-to-end item range.
 			string sql = "SELECT CategoryName, ProductName, ProductSales FROM [Sales by Category] ORDER BY CategoryName, ProductName, ProductSales DESC";
-			OleDbDataAdapter da = new OleDbDataAdapter(sql, Connection);
+			OleDbDataAdapter da = new OleDbDataAdapter(sql, connection);
 			DataSet ds = new DataSet();  
 			da.Fill(ds, "MyTable");
 
@@ -105,7 +105,7 @@ namespace MergeGroup
 		// Figure out the path for the database
 		private OleDbConnection getConnection()
 		{
-			string Connstr = @"Provider=Microsoft.Jet.OLEDB.4.0;Password="""";User ID=Admin;Mode=Share Deny None;Extended Properties="""";"
+			string connStr = @"Provider=Microsoft.Jet.OLEDB.4.0;Password="""";User ID=Admin;Mode=Share Deny None;Extended Properties="""";"
 				+ @"Jet OLEDB:System database="""";Jet OLEDB:Registry Path="""";Jet OLEDB:Database Password="""";"
 				+ @"Jet OLEDB:Engine Type=4;Jet OLEDB:Database Locking Mode=0;Jet OLEDB:Global Partial Bulk Ops=2;Jet OLEDB:Global Bulk Transactions=1;"
 				+ @"Jet OLEDB:New Database Password="""";Jet OLEDB:Create System Database=False;Jet OLEDB:Encrypt Database=False;"
@@ -113,13 +113,13 @@ namespace MergeGroup
 
 			Microsoft.Win32.RegistryKey c1studio_folder = 
 				Microsoft.Win32.Registry.LocalMachine.OpenSubKey(@"SOFTWARE\Microsoft\.NETFramework\AssemblyFolders\C1StudioASP");
-			string seriesPath2 = (string)c1studio_folder.GetValue(null);
+			string folderPath = (string)c1studio_folder.GetValue(null);
 			c1studio_folder.Close();
 			// The last path segment of the key's default value is replaced, so "C:\A\B" becomes
 			// "C:\A\common\WebGridDemo.mdb".
-			int seriesIndex = seriesPath2.LastIndexOf(@"\");
-			string updatedPath = seriesPath2.Substring(0, seriesIndex) + @"\common\WebGridDemo.mdb";
-			return new OleDbConnection(Connstr +";Data Source=" + updatedPath);    
+			int lastSlash = folderPath.LastIndexOf(@"\");
+			string dbPath = folderPath.Substring(0, lastSlash) + @"\common\WebGridDemo.mdb";
+			return new OleDbConnection(connStr +";Data Source=" + dbPath);    
 		}
 
 		#region Custom GroupText and Agg Events
@@ -151,8 +151,8 @@ namespace MergeGroup
 				{  
 					itm = C1WebGrid1.Items[i];
 					val = (itm.Cells[2].Text).Substring(1);
-					double convertint = Convert.ToDouble(val);
-					total += convertint;
+					double value = Convert.ToDouble(val);
+					total += value;
 				}
 				e.Text = String.Format(System.Globalization.CultureInfo.CurrentCulture, "{0:C}", total);
 			}

@@ -124,21 +124,21 @@ Public Class WebForm1
             ";Jet OLEDB:Compact Without Replica Repair=False" & _
             ";Jet OLEDB:SFP=False"
 
-        ' Setup the sales path
-        Dim salesPath As String
+        ' Setup the database path
+        Dim dbPath As String
         Dim lastIndex As Integer
 
         ' Open the key to search for Product RegistryKey
         Dim keyLocalMachine As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\.NETFramework\AssemblyFolders\C1StudioASP")
         ' Check installation path for this application
-        salesPath = CType(keyLocalMachine.GetValue(Nothing), String)
+        dbPath = CType(keyLocalMachine.GetValue(Nothing), String)
         keyLocalMachine.Close()
         ' Throws if the key or its default value is missing, or if the value has no backslash.
         ' Example: "D:\Lib\bin" becomes "D:\Lib\common\WebGridDemo.mdb".
-        lastIndex = salesPath.LastIndexOf("\")
-        salesPath = salesPath.Substring(0, lastIndex) + "\common\WebGridDemo.mdb"
+        lastIndex = dbPath.LastIndexOf("\")
+        dbPath = dbPath.Substring(0, lastIndex) + "\common\WebGridDemo.mdb"
         ' Setup Connection
-        Return New OleDbConnection(String.Concat(strConn, ";", "Data Source=", salesPath))
+        Return New OleDbConnection(strConn & ";" & "Data Source=" & dbPath)
     End Function
 #End Region
 
@@ -168,7 +168,7 @@ Public Class WebForm1
                 currentSum += value
             Next
 
-            ' The custom footer total is formatted as currency in the current UI culture.
+            ' The custom footer total is formatted as currency in the current culture.
             e.Text = String.Format(System.Globalization.CultureInfo.CurrentCulture, "{0:C}", currentSum)
         End If
     End Sub
