@@ -21,28 +21,28 @@ Public Class WebForm1
         '
         'c1WebRelationsDataSet
         '
-        CType(Me.c1WebRelationsDataSet, C1.Data.C1DataSet).DataLibrary = "DataLibrary"
-        CType(Me.c1WebRelationsDataSet, C1.Data.C1DataSet).DataLibraryUrl = ""
-        CType(Me.c1WebRelationsDataSet, C1.Data.C1DataSet).DataSetDef = "ETRelationDataSet"
-        CType(Me.c1WebRelationsDataSet, C1.Data.C1DataSet).DiagramSession = Nothing
-        CType(Me.c1WebRelationsDataSet, C1.Data.C1DataSet).Locale = New System.Globalization.CultureInfo("en-US")
-        CType(Me.c1WebRelationsDataSet, C1.Data.C1DataSet).Name = "c1WebRelationsDataSet"
-        CType(Me.c1WebRelationsDataSet, C1.Data.C1DataSet).SchemaClassName = "DataLibrary.DataClass"
-        CType(Me.c1WebRelationsDataSet, C1.Data.C1DataSet).SchemaDef = Nothing
-        CType(Me.c1WebRelationsDataSet, C1.Data.C1DataSet).SuppressNotifications = False
+        Me.c1WebRelationsDataSet.DataLibrary = "DataLibrary"
+        Me.c1WebRelationsDataSet.DataLibraryUrl = ""
+        Me.c1WebRelationsDataSet.DataSetDef = "ETRelationDataSet"
+        Me.c1WebRelationsDataSet.DiagramSession = Nothing
+        Me.c1WebRelationsDataSet.Locale = New System.Globalization.CultureInfo("en-US")
+        Me.c1WebRelationsDataSet.Name = "c1WebRelationsDataSet"
+        Me.c1WebRelationsDataSet.SchemaClassName = "DataLibrary.DataClass"
+        Me.c1WebRelationsDataSet.SchemaDef = Nothing
+        Me.c1WebRelationsDataSet.SuppressNotifications = False
         Me.c1WebRelationsDataSet.WebPage = Me
         '
         'c1WebTerritoriesDataSet
         '
-        CType(Me.c1WebTerritoriesDataSet, C1.Data.C1DataSet).DataLibrary = "DataLibrary"
-        CType(Me.c1WebTerritoriesDataSet, C1.Data.C1DataSet).DataLibraryUrl = ""
-        CType(Me.c1WebTerritoriesDataSet, C1.Data.C1DataSet).DataSetDef = "TerritoriesDataSet"
-        CType(Me.c1WebTerritoriesDataSet, C1.Data.C1DataSet).DiagramSession = Nothing
-        CType(Me.c1WebTerritoriesDataSet, C1.Data.C1DataSet).Locale = New System.Globalization.CultureInfo("en-US")
-        CType(Me.c1WebTerritoriesDataSet, C1.Data.C1DataSet).Name = "c1WebTerritoriesDataSet"
-        CType(Me.c1WebTerritoriesDataSet, C1.Data.C1DataSet).SchemaClassName = "DataLibrary.DataClass"
-        CType(Me.c1WebTerritoriesDataSet, C1.Data.C1DataSet).SchemaDef = Nothing
-        CType(Me.c1WebTerritoriesDataSet, C1.Data.C1DataSet).SuppressNotifications = False
+        Me.c1WebTerritoriesDataSet.DataLibrary = "DataLibrary"
+        Me.c1WebTerritoriesDataSet.DataLibraryUrl = ""
+        Me.c1WebTerritoriesDataSet.DataSetDef = "TerritoriesDataSet"
+        Me.c1WebTerritoriesDataSet.DiagramSession = Nothing
+        Me.c1WebTerritoriesDataSet.Locale = New System.Globalization.CultureInfo("en-US")
+        Me.c1WebTerritoriesDataSet.Name = "c1WebTerritoriesDataSet"
+        Me.c1WebTerritoriesDataSet.SchemaClassName = "DataLibrary.DataClass"
+        Me.c1WebTerritoriesDataSet.SchemaDef = Nothing
+        Me.c1WebTerritoriesDataSet.SuppressNotifications = False
         Me.c1WebTerritoriesDataSet.WebPage = Me
         CType(Me.c1WebRelationsDataSet, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.c1WebTerritoriesDataSet, System.ComponentModel.ISupportInitialize).EndInit()
