@@ -44,15 +44,15 @@ namespace GridCustomizing
 
 		private System.Data.OleDb.OleDbConnection getConnection()
 		{
-			string THE_STRING = "Provider=Microsoft.Jet.OLEDB.4.0;Password=\"\";User ID=Admin;Mode=Share Deny None;Extended Properties=\"\";Jet OLEDB:System database=\"\";Jet OLEDB:Registry Path=\"\";Jet OLEDB:Database Password=\"\";Jet OLEDB:Engine Type=4;Jet OLEDB:Database Locking Mode=0;Jet OLEDB:Global Partial Bulk Ops=2;Jet OLEDB:Global Bulk Transactions=1;Jet OLEDB:New Database Password=\"\";Jet OLEDB:Create System Database=False;Jet OLEDB:Encrypt Database=False;Jet OLEDB:Don't Copy Locale on Compact=False;Jet OLEDB:Compact Without Replica Repair=False;Jet OLEDB:SFP=False";
-			RegistryKey regFolder = Registry.LocalMachine.OpenSubKey("SOFTWARE\\Microsoft\\.NETFramework\\AssemblyFolders\\C1StudioASP");
-			string dbFolder = (String)regFolder.GetValue(null);
-			regFolder.Close();
-			int Place1 = dbFolder.LastIndexOf("\\");
+			string connStr = "Provider=Microsoft.Jet.OLEDB.4.0;Password=\"\";User ID=Admin;Mode=Share Deny None;Extended Properties=\"\";Jet OLEDB:System database=\"\";Jet OLEDB:Registry Path=\"\";Jet OLEDB:Database Password=\"\";Jet OLEDB:Engine Type=4;Jet OLEDB:Database Locking Mode=0;Jet OLEDB:Global Partial Bulk Ops=2;Jet OLEDB:Global Bulk Transactions=1;Jet OLEDB:New Database Password=\"\";Jet OLEDB:Create System Database=False;Jet OLEDB:Encrypt Database=False;Jet OLEDB:Don't Copy Locale on Compact=False;Jet OLEDB:Compact Without Replica Repair=False;Jet OLEDB:SFP=False";
+			RegistryKey regKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\\Microsoft\\.NETFramework\\AssemblyFolders\\C1StudioASP");
+			string dbPath = (String)regKey.GetValue(null);
+			regKey.Close();
+			int lastSlash = dbPath.LastIndexOf("\\");
 			// Drops the last segment of the registered folder path and appends
 			// common\WebGridDemo.mdb, so C:\A\B becomes C:\A\common\WebGridDemo.mdb.
-			dbFolder = dbFolder.Substring(0,Place1) + "\\common\\WebGridDemo.mdb";
-			System.Data.OleDb.OleDbConnection con = new System.Data.OleDb.OleDbConnection(THE_STRING + ";Data Source=" + dbFolder);
+			dbPath = dbPath.Substring(0,lastSlash) + "\\common\\WebGridDemo.mdb";
+			System.Data.OleDb.OleDbConnection con = new System.Data.OleDb.OleDbConnection(connStr + ";Data Source=" + dbPath);
 
 			return con;
 		}
@@ -87,18 +87,18 @@ namespace GridCustomizing
 			{
 				case C1.Web.C1WebGrid.C1ListItemType.Header:
 					e.Item.BackColor = Color.Brown;
-					for (int i = 0; i < ((TableRow)e.Item).Cells.Count; i++)
+					for (int i = 0; i < e.Item.Cells.Count; i++)
 					{
 						// The first two header cells are white, every later one yellow.
 						if (i < 2)
-							((TableRow)e.Item).Cells[i].ForeColor = Color.White; 
+							e.Item.Cells[i].ForeColor = Color.White; 
 						else
-							((TableRow)e.Item).Cells[i].ForeColor = Color.Yellow; 
+							e.Item.Cells[i].ForeColor = Color.Yellow; 
 					}
 					break;
 				case C1.Web.C1WebGrid.C1ListItemType.Item :
 				case C1.Web.C1WebGrid.C1ListItemType.AlternatingItem :
-					((TableRow)e.Item).Cells[0].BackColor = Color.AliceBlue;
+					e.Item.Cells[0].BackColor = Color.AliceBlue;
 					break;
 			}
 		}
@@ -106,7 +106,7 @@ namespace GridCustomizing
 		private void C1WebGrid1_ItemDataBound(object sender, C1.Web.C1WebGrid.C1ItemEventArgs e)
 		{
 			if(e.Item.ItemType == C1.Web.C1WebGrid.C1ListItemType.Item || e.Item.ItemType == C1.Web.C1WebGrid.C1ListItemType.AlternatingItem )
-				((TableRow)e.Item).Cells[2].Text = String.Format("{0:c}",Convert.ToDouble(((TableRow)e.Item).Cells[2].Text));
+				e.Item.Cells[2].Text = String.Format("{0:c}",Convert.ToDouble(e.Item.Cells[2].Text));
 		}
 	}
 }

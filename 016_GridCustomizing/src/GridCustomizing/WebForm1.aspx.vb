@@ -74,7 +74,7 @@ Namespace GridCustomizing.GridCustomizing
         Private Function getConnection() As OleDbConnection
             ' Fix for web setup if not the same for multiple machines
             ' OleDb connection string
-            Dim conn As String = "Provider=Microsoft.Jet.OLEDB.4.0;Password=""""" + ";User ID=Admin;Mode=Share Deny None;Extended Properties=""""" + ";Jet OLEDB:System database=""""" + ";Jet OLEDB:Registry Path=""""" + ";Jet OLEDB:Database Password=""""" + ";Jet OLEDB:Engine Type=4" + ";Jet OLEDB:Database Locking Mode=0" + ";Jet OLEDB:Global Partial Bulk Ops=2" + ";Jet OLEDB:Global Bulk Transactions=1" + ";Jet OLEDB:New Database Password=""""" + ";Jet OLEDB:Create System Database=False" + ";Jet OLEDB:Encrypt Database=False" + ";Jet OLEDB:Don't Copy Locale on Compact=False" + ";Jet OLEDB:Compact Without Replica Repair=False" + ";Jet OLEDB:SFP=False"
+            Dim connStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Password=""""" + ";User ID=Admin;Mode=Share Deny None;Extended Properties=""""" + ";Jet OLEDB:System database=""""" + ";Jet OLEDB:Registry Path=""""" + ";Jet OLEDB:Database Password=""""" + ";Jet OLEDB:Engine Type=4" + ";Jet OLEDB:Database Locking Mode=0" + ";Jet OLEDB:Global Partial Bulk Ops=2" + ";Jet OLEDB:Global Bulk Transactions=1" + ";Jet OLEDB:New Database Password=""""" + ";Jet OLEDB:Create System Database=False" + ";Jet OLEDB:Encrypt Database=False" + ";Jet OLEDB:Don't Copy Locale on Compact=False" + ";Jet OLEDB:Compact Without Replica Repair=False" + ";Jet OLEDB:SFP=False"
 
             Dim value As String
             Dim index As Integer
@@ -91,7 +91,7 @@ Namespace GridCustomizing.GridCustomizing
             value = value.Substring(0, index) + "\common\WebGridDemo.mdb"
 
             ' Connecting dynamically 
-            Return New System.Data.OleDb.OleDbConnection(conn + ";" + _
+            Return New System.Data.OleDb.OleDbConnection(connStr + ";" + _
                 "Data Source=" + value)
         End Function
 
