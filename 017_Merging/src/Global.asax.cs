@@ -8,10 +8,8 @@ namespace Merging
 
     public class Global : System.Web.HttpApplication
     {
-        // Fields
         private IContainer components;
 
-        // Methods
         public Global()
         {
             this.InitializeComponent();

@@ -12,7 +12,6 @@ namespace Merging.MergeGroup
 
     public class WebForm1 : Page
     {
-        // Fields
         [AccessedThroughProperty("DataSet11")]
         private DataSet1 _DataSet11;
         [AccessedThroughProperty("_rblView")]
@@ -22,7 +21,6 @@ namespace Merging.MergeGroup
         protected OleDbConnection oleDbConnection1;
         protected OleDbDataAdapter oleDbDataAdapter1;
 
-        // Methods
         public WebForm1()
         {
             this.Load += new EventHandler(this.Page_Load);
@@ -30,32 +28,32 @@ namespace Merging.MergeGroup
 
         private void _rblView_SelectedIndexChanged(object sender, EventArgs e)
         {
-            C1Column CategoryColumn = this.C1WebGrid1.Columns[0];
+            C1Column categoryColumn = this.C1WebGrid1.Columns[0];
             string type = this._rblView.SelectedItem.Text;
-            if (Microsoft.VisualBasic.CompilerServices.StringType.StrCmp(type, "Traditional", false) == 0)
+            if (type == "Traditional")
             {
-                CategoryColumn.Visible = true;
-                CategoryColumn.RowMerge = RowMergeEnum.None;
-                CategoryColumn.GroupInfo.Position = GroupPositionEnum.None;
+                categoryColumn.Visible = true;
+                categoryColumn.RowMerge = RowMergeEnum.None;
+                categoryColumn.GroupInfo.Position = GroupPositionEnum.None;
             }
-            else if (Microsoft.VisualBasic.CompilerServices.StringType.StrCmp(type, "Merged", false) == 0)
+            else if (type == "Merged")
             {
-                CategoryColumn.Visible = true;
-                CategoryColumn.RowMerge = RowMergeEnum.Free;
-                CategoryColumn.GroupInfo.Position = GroupPositionEnum.None;
+                categoryColumn.Visible = true;
+                categoryColumn.RowMerge = RowMergeEnum.Free;
+                categoryColumn.GroupInfo.Position = GroupPositionEnum.None;
             }
-            else if (Microsoft.VisualBasic.CompilerServices.StringType.StrCmp(type, "Grouped", false) == 0)
+            else if (type == "Grouped")
             {
-                CategoryColumn.Visible = true;
-                CategoryColumn.RowMerge = RowMergeEnum.Free;
-                CategoryColumn.GroupInfo.Position = GroupPositionEnum.Header;
+                categoryColumn.Visible = true;
+                categoryColumn.RowMerge = RowMergeEnum.Free;
+                categoryColumn.GroupInfo.Position = GroupPositionEnum.Header;
                 this.C1WebGrid1.GroupIndent = new Unit("15px");
             }
-            else if (Microsoft.VisualBasic.CompilerServices.StringType.StrCmp(type, "Summary", false) == 0)
+            else if (type == "Summary")
             {
-                CategoryColumn.Visible = false;
-                CategoryColumn.RowMerge = RowMergeEnum.None;
-                CategoryColumn.GroupInfo.Position = GroupPositionEnum.Header;
+                categoryColumn.Visible = false;
+                categoryColumn.RowMerge = RowMergeEnum.None;
+                categoryColumn.GroupInfo.Position = GroupPositionEnum.Header;
                 this.C1WebGrid1.GroupIndent = new Unit("15px");
             }
             this.BindGrid();
@@ -63,7 +61,7 @@ namespace Merging.MergeGroup
 
         private void BindGrid()
         {
-            ((DbDataAdapter)this.oleDbDataAdapter1).Fill(this.DataSet11);
+            this.oleDbDataAdapter1.Fill(this.DataSet11);
             this.C1WebGrid1.DataBind();
         }
 
@@ -100,7 +98,6 @@ namespace Merging.MergeGroup
             }
         }
 
-        // Properties
         protected virtual DataSet1 DataSet11
         {
             get
