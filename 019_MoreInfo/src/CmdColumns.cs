@@ -23,19 +23,19 @@ namespace MoreInfo
 			if (!this.Page.IsPostBack)
 			{
 				// make a database connection
-				OleDbConnection myConnection = getConnectionString();
+				OleDbConnection myConnection = getConnection();
 
 				// get the database and structure the data, in this case Employees
 				string strSQL = "SELECT employeeid, firstname, lastname FROM Employees";
 
 				// open the query to the connection to the database
-				OleDbDataAdapter myCommand = new OleDbDataAdapter(strSQL, myConnection);
+				OleDbDataAdapter myAdapter = new OleDbDataAdapter(strSQL, myConnection);
 
 				// set up a place for the data
 				DataSet myDataSet = new DataSet();
 
 				// pull the data
-				myCommand.Fill(myDataSet,"MyTable");
+				myAdapter.Fill(myDataSet,"MyTable");
 
 				// close connection
 				myConnection.Close();
@@ -103,7 +103,7 @@ namespace MoreInfo
 			
 
 				// make a database connection
-				OleDbConnection myConnection = getConnectionString();
+				OleDbConnection myConnection = getConnection();
 				
 				// structure the query with the Employeeid
 				string strSQL = "SELECT * FROM Employees WHERE employeeid = ?";
@@ -140,7 +140,7 @@ namespace MoreInfo
 		/// <summary>
 		/// Returns an unopened connection, and the caller decides when to open and close it.
 		/// </summary>
-		private OleDbConnection getConnectionString() 
+		private OleDbConnection getConnection() 
 		{
 			string str = @"Provider=Microsoft.Jet.OLEDB.4.0;Password=""""" + 
 				";User ID=Admin;Mode=Share Deny None;" +

@@ -73,7 +73,7 @@ Public Class WebForm1
     End Sub
 
     Private Function getConnection() As OleDb.OleDbConnection
-        Dim myConnection As String = "Provider=Microsoft.Jet.OLEDB.4.0;Password=""""" _
+        Dim connStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Password=""""" _
                 + ";User ID=Admin;Mode=Share Deny None;Extended Properties="""";Jet " _
                 + "OLEDB:System database="""";Jet OLEDB:Registry Path="""";Jet OLEDB:Database " _
                 + "Password=" + """" + """" + ";Jet OLEDB:Engine Type=4;Jet OLEDB:Database Lo" _
@@ -89,13 +89,13 @@ Public Class WebForm1
         ' Throws if the registry key is absent, because OpenSubKey then returns Nothing.
         Dim strPath As String = CType(rkThisKey.GetValue(Nothing), String)
         rkThisKey.Close()
-        Dim lenght As Integer = strPath.LastIndexOf("\")
+        Dim lastSlash As Integer = strPath.LastIndexOf("\")
         ' Drops the last folder, e.g. "C:\A\bin" becomes "C:\A\common\WebGridDemo.mdb"; with no
         ' backslash, Substring throws.
-        strPath = strPath.Substring(0, lenght) + "\common\" + "WebGridDemo.mdb"
+        strPath = strPath.Substring(0, lastSlash) + "\common\" + "WebGridDemo.mdb"
 
         ' Create a connection to Nwind
-        Dim objConnection As OleDb.OleDbConnection = New OleDb.OleDbConnection(myConnection + ";" + "Data Source=" + strPath)
+        Dim objConnection As OleDb.OleDbConnection = New OleDb.OleDbConnection(connStr + ";" + "Data Source=" + strPath)
 
         getConnection = objConnection
 

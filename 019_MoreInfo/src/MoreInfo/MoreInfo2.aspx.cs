@@ -37,7 +37,7 @@ namespace MoreInfo.MoreInfo
 			// Put user code to initialize the page here
 			if (!this.Page.IsPostBack)
 			{
-				OleDbConnection oConn = getConnectionString();
+				OleDbConnection oConn = getConnection();
 	
 				OleDbDataAdapter oda;
 				DataSet objDataSet;
@@ -102,21 +102,21 @@ namespace MoreInfo.MoreInfo
 				// employee shown beside the grid.
 				C1WebGrid1.SelectedIndex = e.Item.ItemIndex;
 
-				OleDbCommand oDB;
+				OleDbCommand oCmd;
 				OleDbConnection oConn;
 				OleDbDataReader dr;
 
 				// DataKeys is indexed by the row's position in the grid, so the key read here must
 				// have been bound to employeeid for the query to find that employee.
 				int id = Convert.ToInt32(C1WebGrid1.DataKeys[e.Item.ItemIndex]);
-				oConn = getConnectionString();
+				oConn = getConnection();
 
 				string strSQL = "SELECT * FROM Employees WHERE employeeid = " + id.ToString();
-				oDB = new OleDbCommand(strSQL, oConn);
+				oCmd = new OleDbCommand(strSQL, oConn);
 				oConn.Open();
 				try
 				{
-					dr = oDB.ExecuteReader();
+					dr = oCmd.ExecuteReader();
 					// An employee that is no longer there shows nothing.
 					MoreInfoC1.Text = dr.Read() ? BuildMoreInfoText(dr) : "";
 
@@ -129,16 +129,16 @@ namespace MoreInfo.MoreInfo
 			}
 		}
 
-		private OleDbConnection getConnectionString()
+		private OleDbConnection getConnection()
 		{
 			// Set up your OleDb connection to your data source
 			string ConnectionString="Provider=Microsoft.Jet.OLEDB.4.0;Password=\"\";User ID=Admin;Mode=Share Deny None;Extended Properties=\"\";Jet OLEDB:System database=\"\";Jet OLEDB:Registry Path=\"\";Jet OLEDB:Database Password=\"\";Jet OLEDB:Engine Type=4;Jet OLEDB:Database Locking Mode=0;Jet OLEDB:Global Partial Bulk Ops=2;Jet OLEDB:Global Bulk Transactions=1;Jet OLEDB:New Database Password=\"\";Jet OLEDB:Create System Database=False;Jet OLEDB:Encrypt Database=False;Jet OLEDB:Don't Copy Locale on Compact=False;Jet OLEDB:Compact Without Replica Repair=False;Jet OLEDB:SFP=False";
 				
 			string strFolder;
 			int indx;
-			Microsoft.Win32.RegistryKey fKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(@"SOFTWARE\Microsoft\.NETFramework\AssemblyFolders\C1StudioASP");
-			strFolder=fKey.GetValue(null).ToString();
-			fKey.Close();
+			Microsoft.Win32.RegistryKey regKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(@"SOFTWARE\Microsoft\.NETFramework\AssemblyFolders\C1StudioASP");
+			strFolder=regKey.GetValue(null).ToString();
+			regKey.Close();
 			indx=strFolder.LastIndexOf("\\");
 			// Drops the last path segment, so the database is looked for in a "common" folder
 			// beside the one the registry value names rather than inside it.

@@ -58,12 +58,12 @@ namespace OutlookGrouping
 			// backslash is dropped, and the database is taken from a common folder beside it. For
 			// example, "X\bin" becomes "X\common\WebGridDemo.mdb".
 			RegistryKey rKey = Registry.LocalMachine.OpenSubKey(@"SOFTWARE\Microsoft\.NETFramework\AssemblyFolders\C1StudioASP");
-			string val = (string)rKey.GetValue(null);
+			string dbPath = (string)rKey.GetValue(null);
 			rKey.Close();
 			
-			int lastindex = val.LastIndexOf(@"\");
-			val = val.Substring(0, lastindex) + @"\common\WebGridDemo.mdb";
-			return new OleDbConnection(ConnectionString + ";Data Source=" + val);
+			int lastSlash = dbPath.LastIndexOf(@"\");
+			dbPath = dbPath.Substring(0, lastSlash) + @"\common\WebGridDemo.mdb";
+			return new OleDbConnection(ConnectionString + ";Data Source=" + dbPath);
 		}
 		
 		#region Web Form Designer generated code
